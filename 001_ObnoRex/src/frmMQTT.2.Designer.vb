@@ -1,0 +1,4 @@
+Partial Class frmMQTT
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,11 @@
+namespace MBMASTERV7Lib
+{
+	using System.Runtime.InteropServices;
+
+	/// <summary>
+	/// ComVisible(false) keeps it from COM; receives ConnectionEstablished's hConnect.
+	/// </summary>
+	[ComVisible(false)]
+	public delegate void _DMbMasterV7Events_ConnectionEstablishedEventHandler(int hConnect);
+
+}

@@ -1,0 +1,6 @@
+namespace AxMBMASTERV7Lib;
+
+/// <summary>
+/// The sender is the AxMbMasterV7 wrapper, not the COM object.
+/// </summary>
+public delegate void _DMbMasterV7Events_UserMsgResponseEventHandler(object sender, _DMbMasterV7Events_UserMsgResponseEvent e);

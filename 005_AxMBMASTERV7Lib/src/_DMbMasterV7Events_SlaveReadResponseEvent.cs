@@ -1,0 +1,14 @@
+namespace AxMBMASTERV7Lib;
+
+/// <summary>
+/// The handle is copied from the COM event argument.
+/// </summary>
+public class _DMbMasterV7Events_SlaveReadResponseEvent
+{
+    public int hConnect;
+
+    public _DMbMasterV7Events_SlaveReadResponseEvent(int hConnect)
+    {
+        this.hConnect = hConnect;
+    }
+}
