@@ -60,7 +60,7 @@ Public Class UASInterface
             If My.Computer.Name = "DEVHOST.example" Then
                 XMLPath = "C:\GALVEDOR\PROJECTS\Universal Application Software\UniversalObnoRex\XMLs"
             Else
-                XMLPath = Application.StartupPath + "\Devices"
+                XMLPath = IO.Path.Combine(Application.StartupPath, "Devices")
             End If
 
             Dim di As New System.IO.DirectoryInfo(XMLPath)
@@ -82,7 +82,7 @@ Public Class UASInterface
                 Dim FileRead As Boolean = classXMLReader.ReadXMLBasics(myFile.FullName, SupportedDevices(Indx))
                 ' The image named in the XML is resolved against the XML folder, so it must sit
                 ' next to the XML file.
-                SupportedDevices(Indx).DeviceImageFile = XMLPath + "\" + SupportedDevices(Indx).DeviceImageFile
+                SupportedDevices(Indx).DeviceImageFile = IO.Path.Combine(XMLPath, SupportedDevices(Indx).DeviceImageFile)
 
                 'Determine if this version of software supports device
                 If Not String.IsNullOrEmpty(SupportedDevices(Indx).MinimumAppVersion) Then 'MinimumAppVersion can be a string that can have ".", to make comparable, remove "." and convert to an integer.

@@ -186,7 +186,7 @@ Public Class classXMLReader
             MyDescription.ImageName = nd.InnerText
             nd = Doc.SelectSingleNode(Instrument & "/General/Description")
 
-            MyDescription.InstrumentName = nd.InnerText
+            MyDescription.DeviceName = nd.InnerText
 
             nd = Doc.SelectSingleNode(Instrument & "/General/RegisterOrder")
             Reg$ = nd.InnerText

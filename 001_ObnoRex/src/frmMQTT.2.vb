@@ -4,7 +4,7 @@ Imports Newtonsoft.Json
 
 Partial Public Class frmMQTT
 
-    Private Async Sub btnSTARTMQTT_Click(sender As Object, e As EventArgs)
+    Private Async Sub btnSTARTMQTT_Click(sender As Object, e As EventArgs) Handles btnSTARTMQTT.Click
 
         ' Disabled so that a second connect cannot start while this one is awaited. It is
         ' re-enabled only on failure.

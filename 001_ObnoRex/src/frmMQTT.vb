@@ -156,7 +156,7 @@ Public Class frmMQTT
 
             TickAll(True)
 
-            Dim DeviceName As String = MyDeviceInterface.MyDeviceDescription.l
+            Dim DeviceName As String = MyDeviceInterface.MyDeviceDescription.DeviceName
             ' Parentheses are dropped from the topic. For example, "Meter(1)" gives
             ' "devices/Meter1".
             DeviceName = DeviceName.Replace("(", "")

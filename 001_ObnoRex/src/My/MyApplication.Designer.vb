@@ -17,7 +17,7 @@ Namespace My
         
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.frmCONNECT3
+            Me.MainForm = Global.ObnoRex.frmCONNECT3
         End Sub
     End Class
 End Namespace

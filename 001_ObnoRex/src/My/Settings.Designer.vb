@@ -39,6 +39,54 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property CommsSettings() As String
+            Get
+                Return CType(Me("CommsSettings"), String)
+            End Get
+            Set
+                Me("CommsSettings") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("°C")> _
+        Public Property CorF() As String
+            Get
+                Return CType(Me("CorF"), String)
+            End Get
+            Set
+                Me("CorF") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property MqttbrokerHost() As String
+            Get
+                Return CType(Me("MqttbrokerHost"), String)
+            End Get
+            Set
+                Me("MqttbrokerHost") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("text")> _
+        Public Property Mqttformat() As String
+            Get
+                Return CType(Me("Mqttformat"), String)
+            End Get
+            Set
+                Me("Mqttformat") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
