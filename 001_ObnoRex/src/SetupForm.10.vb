@@ -301,7 +301,7 @@ Partial Public Class SetupForm
                     ReDim ResultDec(1)
                     ResultDec(0) = UASInterface.modBUS.WriteSyncRetry(MyDeviceInterface.NodeAddress, Regnum, FloatInts(1))
                     If ResultDec(0) = classModBUSV2.ErrCode.OK Then
-                        ResultDec(1) = UASInterface.modBUS.WriteSyncRetry(MyDeviceInterface.NodeAddress, Regnum, FloatInts(0))
+                        ResultDec(1) = UASInterface.modBUS.WriteSyncRetry(MyDeviceInterface.NodeAddress, Regnum + 1, FloatInts(0))
                         Result = ResultDec(1)
                     Else
                         Result = ResultDec(0)
@@ -326,7 +326,7 @@ Partial Public Class SetupForm
                     ReDim ResultHex(1)
                     ResultHex(0) = winTECHForm.WriteRegisterSyncRetry(MyDeviceInterface.NodeAddress, Regnum, FloatInts(0), 3)
                     If ResultHex(0) = classModBUSV2.ErrCode.OK Then
-                        ResultHex(1) = winTECHForm.WriteRegisterSyncRetry(MyDeviceInterface.NodeAddress, Regnum, FloatInts(1), 3)
+                        ResultHex(1) = winTECHForm.WriteRegisterSyncRetry(MyDeviceInterface.NodeAddress, Regnum + 1, FloatInts(1), 3)
                         Result = ResultHex(1)
                     Else
                         Result = ResultHex(0)
@@ -335,7 +335,7 @@ Partial Public Class SetupForm
                     ReDim ResultHex(1)
                     ResultHex(0) = winTECHForm.WriteRegisterSyncRetry(MyDeviceInterface.NodeAddress, Regnum, FloatInts(1), 3)
                     If ResultHex(0) = classModBUSV2.ErrCode.OK Then
-                        ResultHex(1) = winTECHForm.WriteRegisterSyncRetry(MyDeviceInterface.NodeAddress, Regnum, FloatInts(0), 3)
+                        ResultHex(1) = winTECHForm.WriteRegisterSyncRetry(MyDeviceInterface.NodeAddress, Regnum + 1, FloatInts(0), 3)
                         Result = ResultHex(1)
                     Else
                         Result = ResultHex(0)

@@ -390,9 +390,9 @@ Partial Public Class SetupForm
             ' The user is then warned if "Use table" is checked with nothing registered, and
             ' finally the table is applied when the settings ask for it.
             If AmIOldOptidew() And LCase(MyDeviceInterface.MyDeviceDescription.SetupPages(PageIndex).PageName) = "correction table" Then
-                ' device is Nothing when no settings entry matches the current port, and the ?.
+                ' device is Nothing when the settings hold no "optidew" entry, and the ?.
                 ' chains then treat the table as unregistered.
-                device = MyUserSettings.MyAppSettings.devices.FirstOrDefault(Function(x) x.portname = Me.winTECHForm.CurrentPort.portname)
+                device = MyUserSettings.MyAppSettings.devices.FirstOrDefault(Function(x) x.id = "optidew")
 
                 If device?.correctionfile?.location IsNot Nothing AndAlso device?.correctionfile?.location.Length > 4 Then
                     saved = SaveThefile(device?.correctionfile?.location)
@@ -549,7 +549,7 @@ Partial Public Class SetupForm
                     ' The path is registered only after a successful save, so the registered
                     ' location is a file just written by this form.
                     If AmIOldOptidew() And LCase(MyDeviceInterface.MyDeviceDescription.SetupPages(PageIndex).PageName) = "correction table" Then
-                        MyUserSettings.UpdateOptidewCorrectionFileSettings(MyDeviceInterface.MyDeviceDescription.l, chkUSECORRECTION.Checked, saveFile.FileName)
+                        MyUserSettings.UpdateOptidewCorrectionFileSettings(MyDeviceInterface.MyDeviceDescription.DeviceName, chkUSECORRECTION.Checked, saveFile.FileName)
                         If Not OldOptidew.applyTable(gridTABLE) Then
                             MsgBox("Failed to apply correction table.", vbExclamation, MYTITLE)
                         Else

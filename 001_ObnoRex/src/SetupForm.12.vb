@@ -418,7 +418,7 @@ Partial Public Class SetupForm
     End Sub
 
     Private Sub chkUSECORRECTION_CheckedChanged(sender As Object, e As EventArgs) Handles chkUSECORRECTION.CheckedChanged
-        MyUserSettings.UpdateOptidewCorrectionFileSettings(MyDeviceInterface.MyDeviceDescription.Id, chkUSECORRECTION.Checked, Nothing)
+        MyUserSettings.UpdateOptidewCorrectionFileSettings(MyDeviceInterface.MyDeviceDescription.DeviceName, chkUSECORRECTION.Checked, Nothing)
     End Sub
 
     Private Sub chkAUTOREAD_CheckedChanged(sender As Object, e As EventArgs) Handles chkAUTOREAD.CheckedChanged

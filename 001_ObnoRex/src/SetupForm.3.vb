@@ -404,6 +404,41 @@ Partial Public Class SetupForm
 
     End Sub
 
+    ''' <summary>
+    ''' Puts a table's title and help text on the form at TitleLoc, styled as in NewCategory, and
+    ''' moves TableLoc down below them so the grid does not cover them.
+    ''' </summary>
+    Private Sub NewTableCategory(ByVal CategoryTitle As String, ByVal CategoryHelp As String, ByVal TitleLoc As Point, ByRef TableLoc As Point)
+
+        Dim MyCategory As New Label
+        Dim MyLocalHelp As New Label
+
+        With MyCategory
+            .Text = CategoryTitle
+            .Location = TitleLoc
+            .Font = New Font("Segoe UI", 12.0!, FontStyle.Bold)
+            .BackColor = Color.Transparent
+            .ForeColor = Color.Black
+            .Tag = "CATEGORY TITLE"
+            .AutoSize = True
+        End With
+        Me.Controls.Add(MyCategory)
+
+        With MyLocalHelp
+            .Text = CategoryHelp
+            .Location = New Point(TitleLoc.X, MyCategory.Bottom)
+            .Font = New Font("Segoe UI Semibold", 9!, FontStyle.Regular)
+            .BackColor = Color.Transparent
+            .ForeColor = Color.DimGray
+            .Tag = "CATEGORY HELP"
+            .AutoSize = True
+        End With
+        Me.Controls.Add(MyLocalHelp)
+
+        TableLoc = New Point(TableLoc.X, MyLocalHelp.Bottom + 3)
+
+    End Sub
+
     Private Sub AddRowHeaders()
         Dim ColumnHeadings(3) As Label
 

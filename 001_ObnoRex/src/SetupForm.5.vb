@@ -49,7 +49,7 @@ Partial Public Class SetupForm
 
         Dim iColor As Color
         For rr As UShort = 1 To Rows
-            If LCase(MyDeviceInterface.MyDeviceDescription.SpecialFunction) = "softwarecorf" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.Description), "easidew") And InStr(LCase(lblTITLE.Text), "calibration") And AmIDefG() Then
+            If LCase(MyDeviceInterface.MyDeviceDescription.SpecialFunction) = "softwarecorf" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "easidew") And InStr(LCase(lblTITLE.Text), "calibration") And AmIDefG() Then
                 ' Under this condition the row headers are shown converted by DegCtoF to one
                 ' decimal place.
                 Call SetCellXY(0, rr, FormatNumber(DegCtoF(TableInput.TableRowHeaders(rr - 1)), 1, TriState.True, TriState.False, TriState.False), gridTABLE, Color.DimGray, iColor, True)
@@ -68,7 +68,7 @@ Partial Public Class SetupForm
         Next
 
         ' Whole-row selection is used only for a QMA calibration history table.
-        If LCase(TableInput.Description) = "calibration history" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.Description), "qma") Then
+        If LCase(TableInput.Description) = "calibration history" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "qma") Then
             gridTABLE.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         Else
             gridTABLE.SelectionMode = DataGridViewSelectionMode.CellSelect
@@ -125,7 +125,7 @@ Partial Public Class SetupForm
 
         Dim iColor As Color
         For rr As UShort = 1 To Rows
-            If LCase(MyDeviceInterface.MyDeviceDescription.SpecialFunction) = "softwarecorf" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.Description), "easidew") And InStr(LCase(lblTITLE.Text), "calibration") And AmIDefG() Then
+            If LCase(MyDeviceInterface.MyDeviceDescription.SpecialFunction) = "softwarecorf" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "easidew") And InStr(LCase(lblTITLE.Text), "calibration") And AmIDefG() Then
                 Call SetCellXY(0, rr, FormatNumber(DegCtoF(TableInput.TableRowHeaders(rr - 1)), 1, TriState.True, TriState.False, TriState.False), gridTABLE, Color.DimGray, iColor, True)
             ElseIf InStr(TableInput.TableRowHeaders(rr - 1).ToLower, "#blank") > 0 Then
                 Call SetCellXY(0, rr, "", gridTABLE, Color.DimGray, iColor, True)
@@ -146,7 +146,7 @@ Partial Public Class SetupForm
             Next
         Next
 
-        If LCase(TableInput.Description) = "calibration history" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.Description), "qma") Then
+        If LCase(TableInput.Description) = "calibration history" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "qma") Then
             gridTABLE.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         Else
             gridTABLE.SelectionMode = DataGridViewSelectionMode.CellSelect
@@ -172,7 +172,7 @@ Partial Public Class SetupForm
         ' The correction file is loaded only for the "correction table" page of an older Optidew.
         ' When no Optidew settings or file entry exist, the settings are updated instead.
         If LCase(MyDeviceInterface.MyDeviceDescription.SetupPages(PageIndex).PageName) = "correction table" And AmIOldOptidew() Then
-            Dim G3 As classAppSettingsFile.appsettingsDevice = MyUserSettings.MyAppSettings.devices.FirstOrDefault(Function(dd) dd.devicetype = "optidew")
+            Dim G3 As classAppSettingsFile.appsettingsDevice = MyUserSettings.MyAppSettings.devices.FirstOrDefault(Function(dd) dd.id = "optidew")
             If Not G3 Is Nothing AndAlso Not G3.correctionfile Is Nothing AndAlso G3.correctionfile.location.Length > 4 Then
                 Try
                     If loadTheFile(G3.correctionfile.location) Then
@@ -183,7 +183,7 @@ Partial Public Class SetupForm
                     'do nothing
                 End Try
             Else
-                Call MyUserSettings.UpdateOptidewCorrectionFileSettings("optidew")
+                Call MyUserSettings.UpdateOptidewCorrectionFileSettings("optidew", chkUSECORRECTION.Checked, Nothing)
             End If
         End If
 
@@ -257,7 +257,7 @@ Partial Public Class SetupForm
         Dim Err As classModBUSV2.ErrCode
         Dim ans As MsgBoxResult = Nothing
 
-        If InStr(LCase(MyDeviceInterface.MyDeviceDescription.Description), "qma") Then
+        If InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "qma") Then
             If InStr(LCase(WhatIsBtn), "start calibration") Then
                 Call Status("Checking if cal. can be started...")
                 Call RefreshProperties(, , JustLoadedCal)

@@ -162,13 +162,13 @@ Partial Public Class SetupForm
         MaxRegs = 60 'max 60 registers for each write operation
 
         'Need to decide how many groups of 60 in the total registers
-        iPAGE = CUInt(Math.Ceiling((HighestReg - LowestReg) / MaxRegs))
+        iPAGE = CUInt(Math.Ceiling((HighestReg - LowestReg + 1) / MaxRegs))
 
         'Broken down into pages with a known number of registers per page
 
         ReDim Blocks(-1)
 
-        ' Pages are ceiling((HighestReg - LowestReg) / 60); e.g. 100 to 250 gives 150 / 60 = 2.5,
+        ' Pages are ceiling((HighestReg - LowestReg + 1) / 60); e.g. 100 to 250 gives 151 / 60,
         ' so 3 pages: 100-159, 160-219 and 220-250.
         If iPAGE = 1 Then
             If MySerialMethod = SerialMethod.SERIAL Then

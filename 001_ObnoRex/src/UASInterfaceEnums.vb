@@ -14,6 +14,7 @@ Partial Public Class UASInterface
         HG10 = 2
         OPTICAL = 3
         DG4 = 4
+        MK5 = 5
     End Enum
 
     ''' <summary>
@@ -75,6 +76,30 @@ Partial Public Class UASInterface
         OPT2CALSTRING = 50
         OPT2TCALCODE = 51
         COMBINED = 52
+        L0 = 53
+        L1 = 54
+        L2 = 55
+        RWALL = 56
+        RWALLDP = 57
+        RWALLSDP = 58
+        RWALLSP = 59
+        RWALLTP = 60
+        RWBIT = 61
+        RWDIGITS = 62
+        RWENUMS = 63
+        RWFLOATHI = 64
+        RWFLOATLO = 65
+        RWFLOATTP = 66
+        SHIFTLEFT = 67
+        FLOATB0B1 = 68
+        FLOATB0B1_STARTINCR = 69
+        FLOATB0B1_STARTDECR = 70
+        FLOATB0B1_ENDINCR = 71
+        FLOATB0B1_ENDDECR = 72
+        DAC_PropINT = 73
+        DAC_ANALOGOUTPUT5VOLT = 74
+        FORMATTD = 75
+        VARIABLELETTER = 76
     End Enum
 
     ''' <summary>

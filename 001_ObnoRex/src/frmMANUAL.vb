@@ -22,7 +22,7 @@ Public Class frmMANUAL
 
         Select Case ProfilingForm.HumGenType
 
-            Case UASInterface.HumGenerator.VHG
+            Case UASInterface.HumGenerator.DG4
                 Temp(False)
                 comboHUM.Items.AddRange(ProfilingForm.DG4Dps.ToArray)
                 ' SelectedIndex = 0 throws if DG4Dps is empty, so at least one dew point is
@@ -32,7 +32,7 @@ Public Class frmMANUAL
                 txtHUM.Visible = False
                 lblHUM.Text = "Dew point"
 
-            Case UASInterface.HumGenerator.OPTI
+            Case UASInterface.HumGenerator.OPTICAL
                 comboHUM.Visible = False
                 txtHUM.Visible = True
                 Temp(True)
@@ -86,7 +86,7 @@ Public Class frmMANUAL
 
         Select Case ProfilingForm.HumGenType
 
-            Case UASInterface.HumGenerator.VHG
+            Case UASInterface.HumGenerator.DG4
                 If MsgBox("Are you sure you want to set a dew point of " & comboHUM.SelectedItem & "?",
                           vbQuestion + vbYesNo, MyTheme.about.softwarename) = vbNo Then Exit Sub
 
@@ -106,7 +106,7 @@ Public Class frmMANUAL
                     ProfilingForm.MyProfile.PointHumidity = comboHUM.SelectedItem.ToString & " - set error"
                 End If
 
-            Case UASInterface.HumGenerator.OPTI
+            Case UASInterface.HumGenerator.OPTICAL
                 If IsNumeric(txtHUM.Text) Then
 
                     ' IsNumeric guards this implicit conversion. Out-of-range input is clamped and
@@ -174,7 +174,7 @@ Public Class frmMANUAL
                 Me.Cursor = Cursors.WaitCursor
                 Me.Refresh()
                 Application.DoEvents()
-                ' Unlike the VHG case, the VDS index is passed as an Integer.
+                ' Unlike the DG4 case, the VDS index is passed as an Integer.
                 Dim out As Boolean = ProfilingForm.SetVDSDigIO(comboHUM.SelectedIndex)
                 If out Then
                     ProfilingForm.MyProfile.PointHumidity = comboHUM.SelectedItem.ToString
@@ -185,7 +185,7 @@ Public Class frmMANUAL
         End Select
 
         ' Early exits return before the wait cursor is set, so only this line restores it for the
-        ' VHG and VDS paths.
+        ' DG4 and VDS paths.
         Me.Cursor = Cursors.Default
 
     End Sub
@@ -251,10 +251,10 @@ Public Class frmMANUAL
                     End If
                 End If
 
-            Case UASInterface.HumGenerator.OPTI
+            Case UASInterface.HumGenerator.OPTICAL
                 If IsNumeric(txtT.Text) Then
 
-                    ' The OPTI temperature is clamped to 0..50 °C.
+                    ' The OPTICAL temperature is clamped to 0..50 °C.
                     value = txtT.Text
                     If value > 50.0 Then txtT.Text = "50" : value = 50.0
                     If value < 0.0 Then txtT.Text = "0" : value = 0.0

@@ -392,6 +392,7 @@ Public Class frmmodBUSSLAVE
                 Exit Function
             End If
             SlaveConnected = True
+            refreshregsInfo()
 
             'Set up the registers for userdefined registers and mainregisters to allow master to update each register at a time
             Data1 = modBUSSLAVE.CreateModbusData(CShort(SlaveNode), CShort(3), 0, CShort(MaxRegs))

@@ -140,7 +140,7 @@ Public Class frmmodBusEdit
 
                     WriteStringMidway = txtVAL.Text
                     answer = New UASInterface
-                    answer.floattoints(WriteStringMidway, FloatHI, FloatLO)
+                    answer.floattoints(WriteStringMidway, FloatLO, FloatHI)
                     WriteStringLO = CStr(FloatLO)
                     WriteStringHI = CStr(FloatHI)
 
