@@ -14,7 +14,7 @@ namespace AxMBSLAVEV7Lib
     [DefaultEvent("DataWrittenFromMaster")]
     [AxHost.ClsidAttribute("{c6deb275-0ba7-11d7-8a5c-000476323c57}")]
     [DesignTimeVisible(true)]
-    public class AxMbSlaveV7 : AxHost
+    public partial class AxMbSlaveV7 : AxHost
     {
         /// <summary>
         /// Null until AttachInterfaces succeeds; every property and method checks it first and
@@ -36,6 +36,8 @@ namespace AxMBSLAVEV7Lib
         {
             // Registers AboutBox so the host can show the control's own about dialog.
             SetAboutBoxDelegate(new AxHost.AboutBoxDelegate(AboutBox));
+            // Where the vendor's control is missing, a stand-in takes its place (AxMbSlaveV7.StandIn.cs).
+            UseStandIn();
         }
 
         /// <summary>

@@ -14,6 +14,22 @@ namespace MBMASTERV7Lib
 	[ComImport]
 	public class MbMasterV7Class : _DMbMasterV7, MbMasterV7, _DMbMasterV7Events_Event
 	{
+		[DispId(1)] public virtual extern int BaudRate { get; set; }
+		[DispId(2)] public virtual extern short DataBits { get; set; }
+		[DispId(3)] public virtual extern short Parity { get; set; }
+		[DispId(4)] public virtual extern string PhoneNumber { get; set; }
+		[DispId(5)] public virtual extern short StopBits { get; set; }
+		[DispId(6)] public virtual extern string TCPDevice { get; set; }
+		[DispId(7)] public virtual extern short TimeOut { get; set; }
+		[DispId(8)] public virtual extern short TransmissionMode { get; set; }
+		[DispId(9)] public virtual extern bool UseRTSControl { get; set; }
+		[DispId(10)] public virtual extern short RTSdelay1 { get; set; }
+		[DispId(11)] public virtual extern short RTSdelay2 { get; set; }
+		public virtual extern event _DMbMasterV7Events_ConnectionDroppedEventHandler ConnectionDropped;
+		public virtual extern event _DMbMasterV7Events_ConnectionEstablishedEventHandler ConnectionEstablished;
+		public virtual extern event _DMbMasterV7Events_SlaveWriteResponseEventHandler SlaveWriteResponse;
+		public virtual extern event _DMbMasterV7Events_SlaveReadResponseEventHandler SlaveReadResponse;
+		public virtual extern event _DMbMasterV7Events_UserMsgResponseEventHandler UserMsgResponse;
 		/// <summary>
 		/// Calls are forwarded to the COM object and bound by DispId, so each number must match the
 		/// control's.

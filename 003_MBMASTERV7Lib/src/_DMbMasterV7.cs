@@ -14,6 +14,20 @@ namespace MBMASTERV7Lib
 	public interface _DMbMasterV7
 	{
 		/// <summary>
+		/// Properties with DispIds 1 to 11, as the AxMbMasterV7 wrapper uses them.
+		/// </summary>
+		[DispId(1)] int BaudRate { get; set; }
+		[DispId(2)] short DataBits { get; set; }
+		[DispId(3)] short Parity { get; set; }
+		[DispId(4)] string PhoneNumber { get; set; }
+		[DispId(5)] short StopBits { get; set; }
+		[DispId(6)] string TCPDevice { get; set; }
+		[DispId(7)] short TimeOut { get; set; }
+		[DispId(8)] short TransmissionMode { get; set; }
+		[DispId(9)] bool UseRTSControl { get; set; }
+		[DispId(10)] short RTSdelay1 { get; set; }
+		[DispId(11)] short RTSdelay2 { get; set; }
+		/// <summary>
 		/// DispIds 12 to 28 and -552 must stay equal to those on MbMasterV7Class.
 		/// </summary>
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]

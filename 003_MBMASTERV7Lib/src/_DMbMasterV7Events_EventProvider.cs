@@ -27,6 +27,13 @@ namespace MBMASTERV7Lib
 			m_aEventSinkHelpers = new ArrayList();
 		}
 
+		// The interface's events, each forwarded to the add_ and remove_ methods below.
+		event _DMbMasterV7Events_ConnectionDroppedEventHandler _DMbMasterV7Events_Event.ConnectionDropped { add => add_ConnectionDropped(value); remove => remove_ConnectionDropped(value); }
+		event _DMbMasterV7Events_ConnectionEstablishedEventHandler _DMbMasterV7Events_Event.ConnectionEstablished { add => add_ConnectionEstablished(value); remove => remove_ConnectionEstablished(value); }
+		event _DMbMasterV7Events_SlaveWriteResponseEventHandler _DMbMasterV7Events_Event.SlaveWriteResponse { add => add_SlaveWriteResponse(value); remove => remove_SlaveWriteResponse(value); }
+		event _DMbMasterV7Events_SlaveReadResponseEventHandler _DMbMasterV7Events_Event.SlaveReadResponse { add => add_SlaveReadResponse(value); remove => remove_SlaveReadResponse(value); }
+		event _DMbMasterV7Events_UserMsgResponseEventHandler _DMbMasterV7Events_Event.UserMsgResponse { add => add_UserMsgResponse(value); remove => remove_UserMsgResponse(value); }
+
 		public  void add_ConnectionDropped(_DMbMasterV7Events_ConnectionDroppedEventHandler h)
 		{
 			_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= null;

@@ -62,6 +62,16 @@ namespace MBSLAVEV7Lib
     public interface _DMbSlaveV7
     {
         /// <summary>
+        /// Properties with DispIds 1 to 7, as the AxMbSlaveV7 wrapper uses them.
+        /// </summary>
+        [System.Runtime.InteropServices.DispId(1)] int BaudRate { get; set; }
+        [System.Runtime.InteropServices.DispId(2)] short Parity { get; set; }
+        [System.Runtime.InteropServices.DispId(3)] short DataBits { get; set; }
+        [System.Runtime.InteropServices.DispId(4)] short StopBits { get; set; }
+        [System.Runtime.InteropServices.DispId(5)] short RTSdelay1 { get; set; }
+        [System.Runtime.InteropServices.DispId(6)] short RTSdelay2 { get; set; }
+        [System.Runtime.InteropServices.DispId(7)] bool UseRTSControl { get; set; }
+        /// <summary>
         /// PreserveSig passes the raw return value through. The control reports failure through the
         /// int or bool result, not through an exception, so callers must check it.
         /// </summary>
@@ -174,6 +184,16 @@ namespace MBSLAVEV7Lib
      System.Runtime.InteropServices.ComSourceInterfaces("MBSLAVEV7Lib._DMbSlaveV7Events\0\0")]
     public class MbSlaveV7Class : _DMbSlaveV7, MbSlaveV7, _DMbSlaveV7Events_Event
     {
+        [System.Runtime.InteropServices.DispId(1)] public virtual extern int BaudRate { get; set; }
+        [System.Runtime.InteropServices.DispId(2)] public virtual extern short Parity { get; set; }
+        [System.Runtime.InteropServices.DispId(3)] public virtual extern short DataBits { get; set; }
+        [System.Runtime.InteropServices.DispId(4)] public virtual extern short StopBits { get; set; }
+        [System.Runtime.InteropServices.DispId(5)] public virtual extern short RTSdelay1 { get; set; }
+        [System.Runtime.InteropServices.DispId(6)] public virtual extern short RTSdelay2 { get; set; }
+        [System.Runtime.InteropServices.DispId(7)] public virtual extern bool UseRTSControl { get; set; }
+        public virtual extern event _DMbSlaveV7Events_DataWrittenFromMasterEventHandler DataWrittenFromMaster;
+        public virtual extern event _DMbSlaveV7Events_TCPConnectionFailedEventHandler TCPConnectionFailed;
+        public virtual extern event _DMbSlaveV7Events_MessageTransactionEventHandler MessageTransaction;
         /// <summary>
         /// These are extern members with no managed body. The runtime routes each call to the COM
         /// object by its DispId.

@@ -32,6 +32,11 @@ namespace MBSLAVEV7Lib
 
         #region _DMbSlaveV7Events_Event Members
 
+        // The interface's events, each forwarded to the add_ and remove_ methods below.
+        event _DMbSlaveV7Events_DataWrittenFromMasterEventHandler _DMbSlaveV7Events_Event.DataWrittenFromMaster { add => add_DataWrittenFromMaster(value); remove => remove_DataWrittenFromMaster(value); }
+        event _DMbSlaveV7Events_TCPConnectionFailedEventHandler _DMbSlaveV7Events_Event.TCPConnectionFailed { add => add_TCPConnectionFailed(value); remove => remove_TCPConnectionFailed(value); }
+        event _DMbSlaveV7Events_MessageTransactionEventHandler _DMbSlaveV7Events_Event.MessageTransaction { add => add_MessageTransaction(value); remove => remove_MessageTransaction(value); }
+
         public void add_DataWrittenFromMaster(_DMbSlaveV7Events_DataWrittenFromMasterEventHandler value)
         {
             // One lock guards the list and connection point shared by all three events, so adds
@@ -189,7 +194,7 @@ namespace MBSLAVEV7Lib
 
         public void Dispose()
         {
-            this.Finalize();
+            // C# cannot call Finalize directly; the class has no finalizer, so nothing is lost.
             // Stops the finalizer from running again after the explicit cleanup.
             System.GC.SuppressFinalize(this);
         }

@@ -19,7 +19,7 @@ namespace AxMBMASTERV7Lib;
 [DefaultEvent("ConnectionDropped")]
 [DesignTimeVisible(true)]
 [AxHost.ClsidAttribute("{1a353cc6-0536-11d7-8a5c-000476323c57}")]
-public class AxMbMasterV7 : AxHost
+public partial class AxMbMasterV7 : AxHost
 {
     /// <summary>
     /// This stays null until AttachInterfaces succeeds. Every property and method checks it first
@@ -48,6 +48,8 @@ public class AxMbMasterV7 : AxHost
     {
         // This lets the designer's About box command reach the control through AboutBox.
         SetAboutBoxDelegate(AboutBox);
+        // Where the vendor's control is missing, a stand-in takes its place (AxMbMasterV7.StandIn.cs).
+        UseStandIn();
     }
 
     /// <summary>
