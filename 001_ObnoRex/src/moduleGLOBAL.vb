@@ -2,7 +2,7 @@
 ''' The program's shared state: the one live device interface, the open forms, the theme and the
 ''' helpers that the forms and classes share.
 ''' </summary>
-Module moduleGLOBAL
+Public Module moduleGLOBAL
 
     Public MyDeviceInterface As New UASInterface
     Public MyXML As New classXMLReader
@@ -167,13 +167,21 @@ Module moduleGLOBAL
         Return System.Text.RegularExpressions.Regex.Match(text, "\d+").Value
     End Function
 
-    Public Sub SetCellXY(col As Integer, row As Integer, value As Object, grid As DataGridView, fore As Color, back As Color, bold As Boolean, Optional fontSize As Single = 0)
+    ''' <summary>fontSize is points, or a property's FontSize: "Small", "Normal" or "Large".</summary>
+    Public Sub SetCellXY(col As Integer, row As Integer, value As Object, grid As DataGridView, fore As Color, back As Color, bold As Boolean, Optional fontSize As Object = Nothing)
         Dim cell As DataGridViewCell = grid.Item(col, row)
+        Dim size As Single = grid.Font.Size
+        If IsNumeric(fontSize) Then
+            size = CSng(fontSize)
+        ElseIf LCase(CStr(fontSize)) = "small" Then
+            size -= 1
+        ElseIf LCase(CStr(fontSize)) = "large" Then
+            size += 3
+        End If
         cell.Value = value
         cell.Style.ForeColor = fore
         cell.Style.BackColor = back
-        If fontSize = 0 Then fontSize = grid.Font.Size
-        cell.Style.Font = New Font(grid.Font.FontFamily, fontSize, If(bold, FontStyle.Bold, FontStyle.Regular))
+        cell.Style.Font = New Font(grid.Font.FontFamily, size, If(bold, FontStyle.Bold, FontStyle.Regular))
     End Sub
 
     ''' <summary>Sets a cell of the readings layout, growing the grid to reach it.</summary>
