@@ -213,6 +213,16 @@ Partial Public Class FormMAIN
         ' ChartOptionsForm must exist before PopulateSeriesVisibleMenu, which fills its
         ' menuSERIES.
         ChartOptionsForm = New frmCHARTOPTIONS()
+        ' btnOPTIONS and the tools menu use MqttForm.
+        MqttForm = New frmMQTT()
+
+        ' The readings layout brings its own columns; without one the grid shows the five
+        ' columns FillDataTableManually writes (Description, Value, Unit, Status, Notes).
+        If String.IsNullOrEmpty(MyDeviceInterface.MyDeviceDescription.MainPage.liveReadslayout) Then
+            gridLIVE.ColumnCount = 5
+        Else
+            initlivereadsGrid(MyDeviceInterface.MyDeviceDescription)
+        End If
 
         PopulateSeriesVisibleMenu()
         CentreForm(Me)
@@ -349,11 +359,45 @@ Partial Public Class FormMAIN
         Return image
     End Function
     Public Sub StopMainAcquisition()
+        RemoveHandler MyDeviceInterface.MainAcquisitionEvent, AddressOf MainAcquisitionReceived
         MyDeviceInterface.MainAcquisition(False)
     End Sub
 
     Public Sub StartMainAcquisition()
+        AddHandler MyDeviceInterface.MainAcquisitionEvent, AddressOf MainAcquisitionReceived
         MyDeviceInterface.MainAcquisition(True)
+    End Sub
+
+    ''' <summary>
+    ''' UASInterface raises this from the worker's ProgressChanged, so it runs on the UI thread. A
+    ''' failed read arrives with Dt Nothing and leaves the comms LED red until the next good read.
+    ''' </summary>
+    Private Sub MainAcquisitionReceived(MyDescription As UASInterface.DeviceDescription, Dt As DataTable, St() As String)
+        If Dt Is Nothing Then
+            timerCOMMSLED.Stop()
+            commsLED.Image = My.Resources.red_circle
+            Exit Sub
+        End If
+        commsLED.Image = My.Resources.green_on
+        timerCOMMSLED.Start()
+
+        ' FillDataTableManually also refreshes an open expanded view.
+        If String.IsNullOrEmpty(MyDescription.MainPage.liveReadslayout) Then
+            FillDataTableManually(Dt)
+        Else
+            populateLivereads(MyDescription)
+        End If
+
+        ' Charted at the update rate set in the chart options, and not while paused.
+        If ChartMode(0) = "Running" AndAlso Now >= NextChartUpdate Then
+            NextChartUpdate = Now.AddSeconds(SecondsUpdateInterval)
+            UpdateChart(MyDescription)
+        End If
+
+        If LoggingForm.AmLogging Then LoggingForm.LogReadings(St)
+
+        ' The worker has sent the last tool write, so the tools menu can take the next one.
+        If Not WritePending.WritePending Then menuTOOLS.Enabled = True
     End Sub
 
     Private Function UpdateExpandedResults() As DataTable
@@ -372,7 +416,7 @@ Partial Public Class FormMAIN
         Next
     End Function
 
-    Private Sub gridLIVE_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub gridLIVE_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridLIVE.CellDoubleClick
         Dim PresentPropertyName As String
 
         PresentPropertyName = gridLIVE.Item(0, e.RowIndex).Value

@@ -433,6 +433,7 @@ Partial Public Class FormMAIN
 
             ProfilingForm.Show()
             ProfilingForm.BringToFront()
+            Exit Sub
 
         ElseIf InStr(e.ClickedItem.ToString.ToLower, "terminal") > 0 Then
 
@@ -469,6 +470,7 @@ Partial Public Class FormMAIN
                 Exit Sub
             Else
                 MsgBox("Couldn't stop background communications. Aborting operation.", CType(MsgBoxStyle.Exclamation, MsgBoxStyle), MYTITLE)
+                Exit Sub
             End If
         ElseIf LCase(e.ClickedItem.ToString) = "modbus utility" Then
 

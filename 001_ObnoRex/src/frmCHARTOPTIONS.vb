@@ -59,7 +59,7 @@ Public Class frmCHARTOPTIONS
 
                 ' Uses the first stored device entry with a matching id. The service variant is
                 ' mapped to its base device's id so both share one entry.
-                Dim deviceID = (From n In MyUserSettings.MyAppSettings.devices Where n.id.ToLower = If(MyDeviceInterface.MyDeviceDescription.id.ToLower = "optidew (service)", "optidew", MyDeviceInterface.MyDeviceDescription.id)).FirstOrDefault
+                Dim deviceID = (From n In MyUserSettings.MyAppSettings.devices Where n.id.ToLower = If(MyDeviceInterface.MyDeviceDescription.DeviceName.ToLower = "optidew (service)", "optidew", MyDeviceInterface.MyDeviceDescription.DeviceName.ToLower)).FirstOrDefault
 
                 If deviceID IsNot Nothing Then
 
@@ -129,7 +129,7 @@ Public Class frmCHARTOPTIONS
                 End If
             Next
             ' Only the ticked series are saved, so an all-hidden chart stores an empty list.
-            MyUserSettings.UpdateChartSettings(MyDeviceInterface.MyDeviceDescription.id.ToLower, updownXSPAN.Value, txtYMAX.Text, txtYMIN.Text, seriesVisible, AmIOldOptidew())
+            MyUserSettings.UpdateChartSettings(MyDeviceInterface.MyDeviceDescription.DeviceName.ToLower, updownXSPAN.Value, txtYMAX.Text, txtYMIN.Text, seriesVisible, AmIOldOptidew())
         Catch ex As Exception
             AppLog("Failed to save chart settings", False)
         End Try

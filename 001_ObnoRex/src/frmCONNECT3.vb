@@ -1132,6 +1132,15 @@ EarlyExit:
         AddHandler btnNEXT.Click, AddressOf btnNEXT_Click
     End Sub
 
+    ''' <summary>
+    ''' Enabled only after a passing Test: the connect window steps aside for the options hub.
+    ''' </summary>
+    Private Sub btnNEXT_Click(sender As Object, e As EventArgs)
+        Me.Hide()
+        CentreForm(OptionsForm)
+        OptionsForm.Show()
+    End Sub
+
     Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles btnABOUT.Click
         aboutForm = New frmABOUT(Me)
         aboutForm.ShowDialog(Me)
