@@ -171,8 +171,6 @@ Public Class frmWINTECH
     Public Function ReadRegistersSync(mSlave As Integer, mAddress As Long, mLength As Integer, Optional ByRef Regs() As UShort = Nothing) As classModBUSV2.ErrCode
         ' The caller passes a zero-based register address; the control is given it plus one.
         mAddress = mAddress + 1
-        ' Polls one register more than requested.
-        mLength = mLength + 1
         ' The response handlers read Slave, Cmd, Address and Length from these fields. Only one
         ' request may be outstanding at a time.
         Slave = mSlave

@@ -39,12 +39,12 @@ namespace ModbusControls
         public bool UseRTSControl { get; set; }
 
         /// <summary>
-        /// Listens for masters on Port and returns the connection handle, or 0 (raising
+        /// Listens for masters on 127.0.0.1:Port and returns the connection handle, or 0 (raising
         /// TCPConnectionFailed) when the port cannot be opened.
         /// </summary>
         public int ConnectTCP(short Port)
         {
-            var listener = new Listener { Ui = SynchronizationContext.Current, Tcp = new TcpListener(IPAddress.Any, (ushort)Port) };
+            var listener = new Listener { Ui = SynchronizationContext.Current, Tcp = new TcpListener(IPAddress.Loopback, (ushort)Port) };
             try { listener.Tcp.Start(); }
             catch (SocketException)
             {
