@@ -451,9 +451,10 @@ Partial Public Class SetupForm
     Private Sub SetupForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         gridTABLE.ClearSelection()
         ' Initialising stays True until the form is shown, so values put into the grid beforehand
-        ' are not coloured by CellValueChanged.
+        ' are not coloured by CellValueChanged. Only a form still hidden by Load is made visible:
+        ' Mono raises Shown again from SetVisibleCore(True) until the first Shown returns.
         Initialising = False
-        MyBase.SetVisibleCore(True)
+        If Not Visible Then MyBase.SetVisibleCore(True)
     End Sub
 
     Private Sub gridTABLE_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles gridTABLE.CellBeginEdit
