@@ -79,17 +79,19 @@ Partial Public Class UASInterface
         L0 = 53
         L1 = 54
         L2 = 55
-        RWALL = 56
-        RWALLDP = 57
-        RWALLSDP = 58
-        RWALLSP = 59
-        RWALLTP = 60
-        RWBIT = 61
-        RWDIGITS = 62
-        RWENUMS = 63
-        RWFLOATHI = 64
-        RWFLOATLO = 65
-        RWFLOATTP = 66
+        ' The table types (RW...) name the same formats as the types they equal, so one cell type
+        ' both reads (GetFormattedValue) and writes (WriteTableValue).
+        RWALL = A0
+        RWALLDP = A1
+        RWALLSDP = A2
+        RWALLSP = A3
+        RWALLTP = A4
+        RWBIT = B1
+        RWDIGITS = C1
+        RWENUMS = G1
+        RWFLOATHI = FLOAT_HI_FIRST
+        RWFLOATLO = FLOAT_LO_FIRST
+        RWFLOATTP = FLOAT
         SHIFTLEFT = 67
         FLOATB0B1 = 68
         FLOATB0B1_STARTINCR = 69
