@@ -65,6 +65,12 @@ Partial Public Class SetupForm
                 ' entry per row.
                 gridTABLE.Rows(rr).Cells(CC).Tag = TableInput.TableColumnCells(CC - 1)(rr - 1)
             Next
+            ' The row template is read-only. Making a cell writable frees its row and locks the row's
+            ' other cells on .NET, while Mono keeps the row locked; this gives the .NET result.
+            If Not ImReadOnly Then
+                gridTABLE.Rows(rr).ReadOnly = False
+                gridTABLE.Rows(rr).Cells(0).ReadOnly = True
+            End If
         Next
 
         ' Whole-row selection is used only for a QMA calibration history table.
@@ -144,6 +150,12 @@ Partial Public Class SetupForm
                 gridTABLE.Rows(rr).Cells(CC).ReadOnly = ImReadOnly
                 gridTABLE.Rows(rr).Cells(CC).Tag = TableInput.TableColumnCells(CC - 1)(rr - 1)
             Next
+            ' The row template is read-only. Making a cell writable frees its row and locks the row's
+            ' other cells on .NET, while Mono keeps the row locked; this gives the .NET result.
+            If Not ImReadOnly Then
+                gridTABLE.Rows(rr).ReadOnly = False
+                gridTABLE.Rows(rr).Cells(0).ReadOnly = True
+            End If
         Next
 
         If LCase(TableInput.Description) = "calibration history" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "qma") Then
