@@ -263,6 +263,18 @@ Partial Public Class SetupForm
         Dim myword As UInt16
         Dim myBigWords() As UInt16
 
+        ' Over TCP the same words (GetCellValueIntS encodes them alike) go from RegN on through the
+        ' TCP master, as every other write on this form does.
+        If MySerialMethod = SerialMethod.TCPIP Then
+            myBigWords = GetCellValueIntS(Value, Rules)
+            If myBigWords Is Nothing Then Return classModBUSV2.ErrCode.OK
+            For w As Integer = 0 To UBound(myBigWords)
+                If winTECHForm.WriteRegisterSyncRetry(MyDeviceInterface.NodeAddress, RegN + w, myBigWords(w), 2) <> classModBUSV2.ErrCode.OK Then ErrorFound = True
+            Next
+            If ErrorFound Then Return classModBUSV2.ErrCode.OTHER
+            Return classModBUSV2.ErrCode.OK
+        End If
+
         ' An unlisted register type writes nothing.
         Select Case regT
             Case UASInterface.RegType.RWALL
