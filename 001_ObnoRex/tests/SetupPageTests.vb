@@ -127,7 +127,7 @@ Public Class SetupPageTests
         Dim Texts As String = ""
         Dim t As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
-                               For Each m In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList
+                               For Each m In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
                                    For Each fi In m.GetType.GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String))
                                        Texts &= fi.GetValue(m) & vbLf
                                    Next
