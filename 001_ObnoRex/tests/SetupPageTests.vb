@@ -30,8 +30,9 @@ Public Class SetupPageTests
         For Each f In Forms : f.Dispose() : Next
         MyDeviceInterface.Disconnect()
         For Each p In {Dev, Socat}
-            If Not p.HasExited Then p.Kill()
-            p.WaitForExit(3000)
+            ' SIGTERM lets socat remove its /dev links
+            If Not p.HasExited Then Process.Start("kill", p.Id.ToString).WaitForExit()
+            If Not p.WaitForExit(3000) Then p.Kill()
         Next
     End Sub
 
