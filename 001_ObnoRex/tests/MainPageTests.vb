@@ -148,6 +148,31 @@ Public Class MainPageTests
     End Sub
 
     <Fact>
+    Public Sub LayoutDevice_ReadingGoesToItsLayoutCell()
+        ThemeFolder = Path.Combine(Base, "Theme")
+        MyTheme = getTheme(Path.Combine(ThemeFolder, "theme.xml"))
+        Assert.True(MyXML.ReadXML(Path.Combine(Base, "Devices", "s4000.xml"), MyDeviceInterface.MyDeviceDescription))
+        Dim D = MyDeviceInterface.MyDeviceDescription
+        Dim Regs(19) As UShort
+        Regs(0) = &H4120 ' dew point 10.0 as a float, high word first
+        ReDim D.FormattedOutputValues(UBound(D.DeviceProperties))
+        For i = 0 To UBound(D.DeviceProperties)
+            D.FormattedOutputValues(i) = MyDeviceInterface.GetFormattedProperty(D.DeviceProperties(i), Regs, D, 1)
+        Next
+        MyDeviceInterface.MyDeviceDescription = D
+        MainForm = New FormMAIN
+        MainForm.InitChart(D)
+        MainForm.Show()
+        Try
+            GetType(FormMAIN).GetMethod("MainAcquisitionReceived", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {D, New DataTable, New String() {}})
+            ' Layout "1:0,0": label, value and unit of property 1 from grid column 0 of row 0.
+            Assert.Equal({"Dew point", "10.0", "°C"}, {0, 1, 2}.Select(Function(c) CStr(MainForm.gridLIVE.Item(c, 0).Value)))
+        Finally
+            MainForm.Hide()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Logging_AppendsTheShownReadings_AndStops()
         WithMainPage(
             Sub()
