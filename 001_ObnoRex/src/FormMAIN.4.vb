@@ -209,6 +209,8 @@ Partial Public Class FormMAIN
         Me.Text = MyTheme.mainapp.title
         Me.Icon = MyTheme.appIcon
         picLOGO.Image = MyTheme.appLogo
+        picDEVICE.Image = ChosenDeviceImage
+        Label1.Text = MyDeviceInterface.MyDeviceDescription.DeviceName
         Me.ToolTip1.ToolTipTitle = MyTheme.mainapp.title
         ' ChartOptionsForm must exist before PopulateSeriesVisibleMenu, which fills its
         ' menuSERIES.
