@@ -229,7 +229,7 @@ Public Module moduleGLOBAL
     End Function
 
     Private Function DeviceName() As String
-        Return LCase(MyDeviceInterface.MyDeviceDescription.DeviceName)
+        Return LCase(If(MyDeviceInterface.MyDeviceDescription.DeviceName, ""))
     End Function
 
     Public Function AmIOldOptidew() As Boolean
