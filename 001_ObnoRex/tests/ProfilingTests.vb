@@ -1,0 +1,202 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Text.RegularExpressions
+Imports System.Threading
+
+''' <summary>
+''' Humidity profiling (frmPROFILING, frmMANUAL) against the DAQ board stand-in's log
+''' ($MCCDAQ_LOG) and the Eurotherm and DG-4 stand-ins on socat pty pairs (/dev/ttyS70..73).
+''' Rows last 0.5 min, the shortest the form accepts; the tests bring a running row's end time
+''' forward instead of waiting for it.
+''' </summary>
+Public Class ProfilingTests
+    Implements IDisposable
+
+    Private ReadOnly DaqLog As String = Path.GetTempFileName
+    Private ReadOnly Procs As New List(Of Process)
+    Private ReadOnly Lines As New List(Of String)
+    Private f As frmPROFILING
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("MCCDAQ_LOG", DaqLog)
+        MyTheme = New Theme
+        ' No instrument chosen yet, as when profiling is launched from the connect form
+        MyDeviceInterface.MyDeviceDescription = Nothing
+        MyUserSettings.MyAppSettings.profiling = New classAppSettingsFile.appsettingsProfiling With {
+            .vds = "-100|-90|-80|-70|-60|-50|-40|-30|-20|-10|0|10|20|Purge",
+            .dg4 = "FULL DRY|-70|-60|-50|-40|-30|-20|-10|0|10|20|MIX"}
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If f IsNot Nothing Then
+            f.tmrTIMER.Stop() : f.tmrTEMPSETTLED.Stop()
+            If f.MyEurotherm IsNot Nothing Then f.MyEurotherm.DisconnectEurotherm()
+            If f.GenSerialPort IsNot Nothing Then f.GenSerialPort.Close()
+            f.Dispose()
+        End If
+        ProfilingForm = Nothing
+        For Each p In Procs
+            ' SIGTERM lets socat remove its /dev links
+            If Not p.HasExited Then Process.Start("kill", p.Id.ToString).WaitForExit()
+            If Not p.WaitForExit(3000) Then p.Kill()
+        Next
+        File.Delete(DaqLog)
+    End Sub
+
+    <Fact>
+    Public Sub VdsProfileStepsPausesFinishesAndStops()
+        DigIO = New classDIO
+        Assert.True(DigIO.InitIO())
+        NewForm(UASInterface.HumGenerator.VDS, {"6", "0.5"}, {"7", "0.5"})
+        Answer(Sub() f.btnSTART.PerformClick())
+        Assert.Equal({"6"}, Outs())
+        Pump(1000)
+        Assert.Equal({"6"}, Outs())
+        f.MyProfile.PointEndTime = Now
+        Pump(Function() Outs().Length = 2)
+        Assert.Equal({"6", "7"}, Outs())
+
+        ' Paused past the row's end, the profile holds; resumed, it runs out the rest and finishes
+        f.btnPAUSE.PerformClick()
+        Pump(500)
+        f.MyProfile.PointEndTime = Now
+        Pump(1500)
+        Assert.Equal(frmPROFILING.ProfState.Paused, f.MyProfile.State)
+        f.btnSTART.PerformClick()
+        Pump(Function() f.MyProfile.State = frmPROFILING.ProfState.Finished)
+        Assert.Equal(2, Outs().Length)
+
+        ' STOP ends a running profile at its point
+        Answer(Sub() f.btnSTART.PerformClick())
+        Assert.Equal({"6", "7", "6"}, Outs())
+        Answer(Sub() f.btnSTOP.PerformClick())
+        Pump(Function() f.MyProfile.State = frmPROFILING.ProfState.IDLE)
+        Assert.False(f.tmrTIMER.Enabled)
+        Assert.Equal("Profile stopped at point 1", f.statusLABEL.Text)
+    End Sub
+
+    <Fact>
+    Public Sub VdsWithEurothermWritesSetpointThenSetsDewPointOnceSettled()
+        DigIO = New classDIO
+        Assert.True(DigIO.InitIO())
+        Device(70, "eurotherm")
+        NewForm(UASInterface.HumGenerator.VDS)
+        f.comboCOMMPORT.SelectedItem = "Serial port (/dev/ttyS70)"
+        f.btnCONNECT.PerformClick()
+        Assert.True(f.MyEurotherm.Connected)
+        AddRows({"6", "22.5", "0.5"}, {"7", "24", "0.5"})
+        Answer(Sub() f.btnSTART.PerformClick())
+        Pump(Function() Said().Contains("write 2 = 225"))
+        Assert.Empty(Outs())
+        ' Settling takes 100 settled ticks (50 s): start the count near its end
+        f.TempSettledCounter = 95
+        Pump(Function() Outs().Length > 0)
+        Assert.Equal({"6"}, Outs())
+        Answer(Sub() f.btnSTOP.PerformClick())
+        Pump(Function() f.MyProfile.State = frmPROFILING.ProfState.IDLE And Not f.MyEurotherm.Bgw.IsBusy)
+    End Sub
+
+    <Fact>
+    Public Sub Dg4ProfileAndManualModeSendDgLines()
+        Device(72, "dg4")
+        NewForm(UASInterface.HumGenerator.DG4, {"4", "0.5"})
+        f.comboCOMMPORT.SelectedItem = "Serial port (/dev/ttyS72)"
+        f.btnCONNECT.PerformClick()
+        Answer(Sub() f.btnSTART.PerformClick())
+        Pump(Function() Said().Contains("""DG:04"""))
+        Answer(Sub() f.btnSTOP.PerformClick())
+        Pump(Function() f.MyProfile.State = frmPROFILING.ProfState.IDLE)
+        Using m As New frmMANUAL
+            m.Show()
+            m.comboHUM.SelectedIndex = 2
+            Answer(Sub() m.btnSETHUM.PerformClick())
+            Pump(Function() Said().Contains("""DG:02"""))
+            Assert.Equal("-60", f.MyProfile.PointHumidity)
+        End Using
+    End Sub
+
+    ' Each row: the dew point list position, then the remaining columns' text
+    Private Sub NewForm(Gen As UASInterface.HumGenerator, ParamArray Rows()() As String)
+        f = New frmPROFILING(Gen)
+        ProfilingForm = f
+        f.Show()
+        AddRows(Rows)
+    End Sub
+
+    Private Sub AddRows(ParamArray Rows()() As String)
+        For Each r In Rows
+            f.btnADDROW.PerformClick()
+            Dim Row = f.gridPROFILE.Rows(f.gridPROFILE.RowCount - 1)
+            Row.Cells(1).Value = CType(Row.Cells(1), DataGridViewComboBoxCell).Items(CInt(r(0)))
+            For i = 1 To r.Length - 1
+                Row.Cells(i + 1).Value = r(i)
+            Next
+        Next
+    End Sub
+
+    ' The values written to the DAQ port, in order
+    Private Function Outs() As String()
+        Return Regex.Matches(File.ReadAllText(DaqLog), "DOut \w+ (\d+)").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToArray
+    End Function
+
+    ' Runs Act, answering each message box it opens with Yes
+    Private Shared Sub Answer(Act As Action)
+        Using t As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each m In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                       m.DialogResult = DialogResult.Yes
+                                   Next
+                               End Sub
+            t.Start()
+            Act()
+        End Using
+    End Sub
+
+    Private Shared Sub Pump(Ms As Integer)
+        Dim sw = Stopwatch.StartNew
+        Do While sw.ElapsedMilliseconds < Ms
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Private Shared Sub Pump(Cond As Func(Of Boolean))
+        Dim sw = Stopwatch.StartNew
+        Do Until Cond()
+            Assert.True(sw.ElapsedMilliseconds < 20000, "timed out")
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ' socat pair /dev/ttyS(n) - /dev/ttyS(n+1), with the device stand-in on the second end
+    Private Sub Device(n As Integer, Mode As String)
+        Dim Root = AppDomain.CurrentDomain.BaseDirectory
+        Do Until Directory.Exists(Path.Combine(Root, "stubs"))
+            Root = Path.GetDirectoryName(Root.TrimEnd("/"c))
+        Loop
+        Start("socat", $"pty,raw,echo=0,link=/dev/ttyS{n} pty,raw,echo=0,link=/dev/ttyS{n + 1}")
+        Pump(Function() File.Exists($"/dev/ttyS{n + 1}"))
+        Start("mono", Path.Combine(Root, "stubs", "Devices", "bin", "Debug", "net48", "Devices.exe") & $" {Mode} /dev/ttyS{n + 1}")
+        Pump(Function() Said().Contains("running"))
+    End Sub
+
+    Private Sub Start(Exe As String, Args As String)
+        Dim p As New Process With {.StartInfo = New ProcessStartInfo(Exe, Args) With {.UseShellExecute = False, .RedirectStandardOutput = True}}
+        AddHandler p.OutputDataReceived, Sub(s, e)
+                                             SyncLock Lines
+                                                 If e.Data IsNot Nothing Then Lines.Add(e.Data)
+                                             End SyncLock
+                                         End Sub
+        p.Start()
+        p.BeginOutputReadLine()
+        Procs.Add(p)
+    End Sub
+
+    Private Function Said() As String
+        SyncLock Lines
+            Return String.Join(vbLf, Lines)
+        End SyncLock
+    End Function
+
+End Class
