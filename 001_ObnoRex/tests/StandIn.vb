@@ -32,7 +32,12 @@ Public Class StandIn
             .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
         AddHandler Device.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then Out.Add(e.Data)
         Device.BeginOutputReadLine()
-        Next_("running")
+        Try
+            Next_("running")
+        Catch
+            Dispose()
+            Throw
+        End Try
     End Sub
 
     ''' <summary>
