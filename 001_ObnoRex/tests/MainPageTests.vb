@@ -4,51 +4,9 @@ Imports System.Threading
 
 ''' <summary>The Modbus RTU stand-in on a socat pty pair (/dev/ttyS36 for the program, ttyS37 for it).</summary>
 Public Class MainPageRig
-    Implements IDisposable
-    Public Const Port As String = "/dev/ttyS36", DevPort As String = "/dev/ttyS37"
-    Private ReadOnly Socat, Dev As Process
-    Private ReadOnly Out As New Text.StringBuilder
-
+    Inherits StandIn
     Public Sub New()
-        Unlink()
-        Socat = Process.Start(New ProcessStartInfo("socat", $"pty,raw,echo=0,link={Port} pty,raw,echo=0,link={DevPort}") With {.UseShellExecute = False})
-        Dim Root As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until Directory.Exists(Path.Combine(Root.FullName, "stubs"))
-            Root = Root.Parent
-        Loop
-        Dim Exe As String = Path.Combine(Root.FullName, "stubs", "Devices", "bin", "Debug", "net48", "Devices.exe")
-        MainPageTests.Pump(Function() File.Exists(Port) AndAlso File.Exists(DevPort), 5)
-        Dev = New Process With {.StartInfo = New ProcessStartInfo("mono", $"""{Exe}"" rtu {DevPort}") With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}}
-        AddHandler Dev.OutputDataReceived, AddressOf Received
-        Dev.Start()
-        Dev.BeginOutputReadLine()
-        MainPageTests.Pump(Function() Logged.Contains("running"), 10)
-    End Sub
-
-    Private Sub Received(s As Object, e As DataReceivedEventArgs)
-        SyncLock Out : Out.AppendLine(e.Data) : End SyncLock
-    End Sub
-
-    Public Sub Send(ParamArray Lines() As String)
-        For Each L In Lines : Dev.StandardInput.WriteLine(L) : Next
-        Dev.StandardInput.Flush()
-    End Sub
-
-    Public Function Logged() As String
-        SyncLock Out : Return Out.ToString : End SyncLock
-    End Function
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each P In {Dev, Socat}
-            Try : P.Kill() : P.WaitForExit(3000) : Catch : End Try
-        Next
-        Unlink()
-    End Sub
-
-    ' socat, killed, leaves its links behind.
-    Private Sub Unlink()
-        File.Delete(Port)
-        File.Delete(DevPort)
+        MyBase.New(36, "rtu")
     End Sub
 End Class
 
@@ -83,16 +41,6 @@ Public Class MainPageTests
         Me.Rig = Rig
     End Sub
 
-    Public Shared Function Pump(Cond As Func(Of Boolean), Optional Secs As Double = 15) As Boolean
-        Dim Sw = Stopwatch.StartNew
-        Do
-            Application.DoEvents()
-            If Cond() Then Return True
-            Thread.Sleep(20)
-        Loop While Sw.Elapsed.TotalSeconds < Secs
-        Return False
-    End Function
-
     ''' <summary>The main grid's value for a description (grid row 0 is the header).</summary>
     Private Function Value(Name As String) As String
         For Each R As DataGridViewRow In MainForm.gridLIVE.Rows
@@ -107,8 +55,8 @@ Public Class MainPageTests
         MyTheme = getTheme(Path.Combine(ThemeFolder, "theme.xml"))
         MySerialMethod = SerialMethod.SERIAL
         Assert.True(MyXML.ReadXML(Path.Combine(Base, "Devices", "hygrometer_mh1.xml"), MyDeviceInterface.MyDeviceDescription))
-        Assert.Equal(classModBUSV2.ErrCode.OK, MyDeviceInterface.Connect(MainPageRig.Port, 1))
-        Rig.Send("set 1 125", "set 2 231", "set 3 456", "setf 4 101.3", "set 6 0", "set 7 0", "set 8 5", "set 20 450", "set 21 60")
+        Assert.Equal(classModBUSV2.ErrCode.OK, MyDeviceInterface.Connect(Rig.Port, 1))
+        For Each L In {"set 1 125", "set 2 231", "set 3 456", "setf 4 101.3", "set 6 0", "set 7 0", "set 8 5", "set 20 450", "set 21 60"} : Rig.Send(L) : Next
         SynchronizationContext.SetSynchronizationContext(New TestUiContext)
         Try
             MainForm = Nothing
@@ -117,7 +65,7 @@ Public Class MainPageTests
             OptionsForm.Show()
             ' The hub's first tile is the main page.
             CType(OptionsForm.flowMENU.Controls(0), ObnoRex.MenuItem).MyButton.PerformClick()
-            Assert.True(Pump(Function() Value("Dew point") = "12.5"), "no reading reached the grid")
+            Assert.True(StandIn.Pump(Function() Value("Dew point") = "12.5"), "no reading reached the grid")
             Body()
         Finally
             If MainForm IsNot Nothing Then MainForm.StopMainAcquisition() : MainForm.Hide()
@@ -136,14 +84,14 @@ Public Class MainPageTests
                              {Value("Temperature"), Value("Relative humidity"), Value("Pressure"), Value("Status"), Value("Alarms")})
                 ' The chart's data, as chart options saves it: one column per charted property.
                 Dim F As String = Path.GetTempFileName
-                Assert.True(Pump(Function()
+                Assert.True(StandIn.Pump(Function()
                                      MainForm.graphMAIN.SaveToTextFile(F, False, 2, "HH:mm:ss", "#")
                                      Return File.ReadAllText(F).Contains("#12.50#23.10#45.60#101.30")
                                  End Function), "no chart point")
                 Assert.StartsWith("Date Time#Dew point#Temperature#Relative humidity#Pressure", File.ReadAllText(F))
                 File.Delete(F)
                 Rig.Send("set 1 150")
-                Assert.True(Pump(Function() Value("Dew point") = "15.0"))
+                Assert.True(StandIn.Pump(Function() Value("Dew point") = "15.0"))
             End Sub)
     End Sub
 
@@ -182,10 +130,10 @@ Public Class MainPageTests
                 LoggingForm.txtFILE.Text = F
                 LoggingForm.Show()
                 LoggingForm.btnSTART.PerformClick()
-                Assert.True(Pump(Function() File.Exists(F) AndAlso File.ReadAllLines(F).Length >= 3))
+                Assert.True(StandIn.Pump(Function() File.Exists(F) AndAlso File.ReadAllLines(F).Length >= 3))
                 LoggingForm.StopLogging(False)
                 Dim Lines = File.ReadAllLines(F)
-                Pump(Function() False, 1.5)
+                StandIn.Pump(Function() False, 1.5)
                 Assert.Equal(Lines.Length, File.ReadAllLines(F).Length)
                 Assert.Equal("Date/Time	Dew point	Temperature	Relative humidity	Pressure	Status	Alarms", Lines(0))
                 Assert.EndsWith("	12.5	23.1	45.6	101.30	OK	High humidity; Sensor contamination", Lines(2))
@@ -221,10 +169,10 @@ Public Class MainPageTests
             Sub()
                 Dim Item = MainForm.menuTOOLS.Items.Cast(Of ToolStripItem).First(Function(i) i.Text.StartsWith("Start self-check"))
                 GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm.menuTOOLS, {New ToolStripItemClickedEventArgs(Item)})
-                Assert.True(Pump(Function() Value("Mode") = "Self-check"))
-                Assert.Contains("write 7 = 1", Rig.Logged)
+                Assert.True(StandIn.Pump(Function() Value("Mode") = "Self-check"))
+                Assert.Contains("write 7 = 1", Rig.Said())
                 ' The next acquisition frees the menu for another write.
-                Assert.True(Pump(Function() MainForm.menuTOOLS.Enabled, 3))
+                Assert.True(StandIn.Pump(Function() MainForm.menuTOOLS.Enabled, 3))
             End Sub)
     End Sub
 
@@ -236,14 +184,14 @@ Public Class MainPageTests
                 MainForm.InteractiveForm = New frmMAIN_INTERACTIVE(Tool)
                 Dim G = MainForm.InteractiveForm.gridITEMS
                 MainForm.InteractiveForm.Show()
-                Assert.True(Pump(Function() CStr(G.Rows(0).Cells(2).Value) = "450" AndAlso CStr(G.Rows(1).Cells(2).Value) = "60"))
+                Assert.True(StandIn.Pump(Function() CStr(G.Rows(0).Cells(2).Value) = "450" AndAlso CStr(G.Rows(1).Cells(2).Value) = "60"))
                 G.CurrentCell = G.Rows(1).Cells(2)
                 G.Rows(1).Cells(2).Value = "30"
                 ' Changed on the device only: the read after the write must bring it.
                 Rig.Send("set 20 470")
                 MainForm.InteractiveForm.btnWRITE.PerformClick()
-                Assert.True(Pump(Function() CStr(G.Rows(0).Cells(2).Value) = "470" AndAlso CStr(G.Rows(1).Cells(2).Value) = "30"))
-                Assert.Contains("write 21 = 30", Rig.Logged)
+                Assert.True(StandIn.Pump(Function() CStr(G.Rows(0).Cells(2).Value) = "470" AndAlso CStr(G.Rows(1).Cells(2).Value) = "30"))
+                Assert.Contains("write 21 = 30", Rig.Said())
                 MainForm.InteractiveForm.Close()
             End Sub)
     End Sub
@@ -257,11 +205,11 @@ Public Class MainPageTests
                 Term.Show()
                 Term.txtTX.Text = "ver"
                 Term.btnSEND.PerformClick()
-                Assert.True(Pump(Function() Rig.Logged.Contains("76 65 72 0D"), 5))
-                Using W As New FileStream(MainPageRig.DevPort, FileMode.Open, FileAccess.Write)
+                Assert.True(StandIn.Pump(Function() Rig.Said().Contains("76 65 72 0D"), 5))
+                Using W As New FileStream(Rig.Dev, FileMode.Open, FileAccess.Write)
                     W.Write(Text.Encoding.ASCII.GetBytes("Optidew 36062" & vbCr), 0, 14)
                 End Using
-                Assert.True(Pump(Function() Term.txtRX.Text.Contains("Optidew 36062" & vbCrLf), 5))
+                Assert.True(StandIn.Pump(Function() Term.txtRX.Text.Contains("Optidew 36062" & vbCrLf), 5))
                 Term.Close()
             End Sub)
     End Sub

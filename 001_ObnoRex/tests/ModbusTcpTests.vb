@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading
@@ -12,7 +11,7 @@ Public Class ModbusTcpTests
     Const DevPort As Integer = 15055, SlavePort As Integer = 15056, MutePort As Integer = 15057, DeadPort As Integer = 15058
     Private ReadOnly Bin As String = AppDomain.CurrentDomain.BaseDirectory
     Private ReadOnly OldContext As SynchronizationContext = SynchronizationContext.Current
-    Private Dev As Process
+    Private Dev As StandIn
 
     Public Sub New()
         ' Events come on the thread that connected, as on the program's UI thread
@@ -25,36 +24,14 @@ Public Class ModbusTcpTests
 
     ' The hygrometer stand-in: registers 0..9999, 0..199 holding 100 + address
     Private Sub StartDevice()
-        Dim cfg = New IO.DirectoryInfo(Bin.TrimEnd("/"c, "\"c)).Parent.Name
-        Dim exe = IO.Path.GetFullPath(IO.Path.Combine(Bin, "../../../../../stubs/Devices/bin", cfg, "net48/Devices.exe"))
-        Dev = Process.Start(New ProcessStartInfo("mono", """" & exe & """ tcp " & DevPort) With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
-        Dev.BeginOutputReadLine()
-        Assert.True(Pump(Function()
-                             Try
-                                 Using c As New TcpClient("127.0.0.1", DevPort) : End Using
-                                 Return True
-                             Catch ex As SocketException
-                                 Return False
-                             End Try
-                         End Function))
+        Dev = New StandIn("tcp", CStr(DevPort))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         winTECHForm.Disconnect()
-        If Dev IsNot Nothing Then Dev.Kill() : Dev.WaitForExit(5000)
+        If Dev IsNot Nothing Then Dev.Dispose()
         SynchronizationContext.SetSynchronizationContext(OldContext)
     End Sub
-
-    ' Pumps messages until ok() holds (True) or 15 s pass (False)
-    Private Shared Function Pump(ok As Func(Of Boolean)) As Boolean
-        Dim sw = Stopwatch.StartNew()
-        Do Until ok()
-            If sw.ElapsedMilliseconds > 15000 Then Return False
-            Application.DoEvents()
-            Thread.Sleep(100)
-        Loop
-        Return True
-    End Function
 
     ' One Modbus TCP request from an outside master; returns the registers of a read reply
     Private Shared Function Mb(port As Integer, ParamArray pdu() As Byte) As UShort()
@@ -114,21 +91,21 @@ Public Class ModbusTcpTests
             Assert.True(slave.ConnectSlave(9600, 0, 8, 0, 1, 1, SlavePort))
             ' Main-register mode serves the device file's main-page block, registers 0-8
             slave.chkREADREGS.Checked = True
-            Assert.True(Pump(Function() Mb(SlavePort, 3, 0, 0, 0, 9).SequenceEqual(Seq(100, 9))))
+            Assert.True(StandIn.Pump(Function() Mb(SlavePort, 3, 0, 0, 0, 9).SequenceEqual(Seq(100, 9))))
             ' A master's write goes on to the device (one write at a time: the bridge keeps one)
             Mb(SlavePort, 6, 0, 7, &H10, &HE1)
-            Assert.True(Pump(Function() slave.MasterMsg.Text = "Write hold'reg. 7 with 4321 - DONE"))
+            Assert.True(StandIn.Pump(Function() slave.MasterMsg.Text = "Write hold'reg. 7 with 4321 - DONE"))
             Assert.Equal(Seq(4321, 1), Mb(DevPort, 3, 0, 7, 0, 1))
             ' Registers 3000/3001 choose the user-defined block: 20, 3 registers
             Mb(SlavePort, 6, &HB, &HB8, 0, 20)
-            Assert.True(Pump(Function() slave.txtREG3000.Text = "20"))
+            Assert.True(StandIn.Pump(Function() slave.txtREG3000.Text = "20"))
             Mb(SlavePort, 6, &HB, &HB9, 0, 3)
-            Assert.True(Pump(Function() slave.txtREG3001.Text = "3"))
+            Assert.True(StandIn.Pump(Function() slave.txtREG3001.Text = "3"))
             slave.chkREADREGS.Checked = False
-            Assert.True(Pump(Function() Not slave.BackGroundSlave.IsBusy))
+            Assert.True(StandIn.Pump(Function() Not slave.BackGroundSlave.IsBusy))
             slave.radUPDATEUSERDEFINEDREGS.Checked = True
             slave.chkREADREGS.Checked = True
-            Assert.True(Pump(Function() Mb(SlavePort, 3, 0, 20, 0, 3).SequenceEqual(Seq(120, 3))))
+            Assert.True(StandIn.Pump(Function() Mb(SlavePort, 3, 0, 20, 0, 3).SequenceEqual(Seq(120, 3))))
         Finally
             slave.DisconnectSlave()
             slave.Dispose()

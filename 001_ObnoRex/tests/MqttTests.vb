@@ -25,14 +25,6 @@ Public Class MqttTests
         Return f
     End Function
 
-    Private Shared Sub Pump(done As Func(Of Boolean), Optional ms As Integer = 10000)
-        Dim sw = Stopwatch.StartNew()
-        Do Until done() OrElse sw.ElapsedMilliseconds > ms
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
     ' Clicks Start and returns the first message a subscriber gets on the form's topic.
     Private Shared Function StartAndReceive(f As frmMQTT) As String
         Dim psi As New ProcessStartInfo("mosquitto_sub", "-h 127.0.0.1 -C 1 -W 15 -t """ & f.txtTOPIC.Text & """") With {
@@ -40,7 +32,7 @@ Public Class MqttTests
         Using p = Process.Start(psi)
             Threading.Thread.Sleep(300)
             f.btnSTARTMQTT.PerformClick()
-            Pump(Function() p.HasExited, 15000)
+            StandIn.Pump(Function() p.HasExited, 15)
             If Not p.HasExited Then p.Kill()
             Assert.Equal("CONNECTED", f.lblSTATE.Text)
             Return p.StandardOutput.ReadToEnd()
@@ -49,7 +41,7 @@ Public Class MqttTests
 
     Private Shared Sub StopClient(f As frmMQTT)
         f.btnSTOPMQTT.PerformClick()
-        Pump(Function() f.btnSTARTMQTT.Enabled)
+        StandIn.Pump(Function() f.btnSTARTMQTT.Enabled, 10)
         Assert.False(f.MqttClient.IsConnected)
         Assert.Equal("NOT CONNECTED", f.lblSTATE.Text)
     End Sub
@@ -97,7 +89,7 @@ Public Class MqttTests
         t.Start()
         Try
             f.btnSTARTMQTT.PerformClick()
-            Pump(Function() shown IsNot Nothing AndAlso f.btnSTARTMQTT.Enabled)
+            StandIn.Pump(Function() shown IsNot Nothing AndAlso f.btnSTARTMQTT.Enabled, 10)
             Assert.Equal("Mqtt publisher error.", shown)
             Assert.True(f.btnSTARTMQTT.Enabled)
             Assert.False(f.MqttClient.IsConnected)

@@ -1,7 +1,5 @@
-Imports System.Diagnostics
 Imports System.IO
 Imports System.Text.RegularExpressions
-Imports System.Threading
 
 ''' <summary>
 ''' Humidity profiling (frmPROFILING, frmMANUAL) against the DAQ board stand-in's log
@@ -13,8 +11,7 @@ Public Class ProfilingTests
     Implements IDisposable
 
     Private ReadOnly DaqLog As String = Path.GetTempFileName
-    Private ReadOnly Procs As New List(Of Process)
-    Private ReadOnly Lines As New List(Of String)
+    Private Dev As StandIn
     Private f As frmPROFILING
 
     Public Sub New()
@@ -35,11 +32,7 @@ Public Class ProfilingTests
             f.Dispose()
         End If
         ProfilingForm = Nothing
-        For Each p In Procs
-            ' SIGTERM lets socat remove its /dev links
-            If Not p.HasExited Then Process.Start("kill", p.Id.ToString).WaitForExit()
-            If Not p.WaitForExit(3000) Then p.Kill()
-        Next
+        If Dev IsNot Nothing Then Dev.Dispose()
         File.Delete(DaqLog)
     End Sub
 
@@ -48,7 +41,7 @@ Public Class ProfilingTests
         DigIO = New classDIO
         Assert.True(DigIO.InitIO())
         NewForm(UASInterface.HumGenerator.VDS, {"6", "0.5"}, {"7", "0.5"})
-        Answer(Sub() f.btnSTART.PerformClick())
+        StandIn.Answer(Sub() f.btnSTART.PerformClick())
         Assert.Equal({"6"}, Outs())
         Pump(1000)
         Assert.Equal({"6"}, Outs())
@@ -67,9 +60,9 @@ Public Class ProfilingTests
         Assert.Equal(2, Outs().Length)
 
         ' STOP ends a running profile at its point
-        Answer(Sub() f.btnSTART.PerformClick())
+        StandIn.Answer(Sub() f.btnSTART.PerformClick())
         Assert.Equal({"6", "7", "6"}, Outs())
-        Answer(Sub() f.btnSTOP.PerformClick())
+        StandIn.Answer(Sub() f.btnSTOP.PerformClick())
         Pump(Function() f.MyProfile.State = frmPROFILING.ProfState.IDLE)
         Assert.False(f.tmrTIMER.Enabled)
         Assert.Equal("Profile stopped at point 1", f.statusLABEL.Text)
@@ -79,38 +72,38 @@ Public Class ProfilingTests
     Public Sub VdsWithEurothermWritesSetpointThenSetsDewPointOnceSettled()
         DigIO = New classDIO
         Assert.True(DigIO.InitIO())
-        Device(70, "eurotherm")
+        Dev = New StandIn(70, "eurotherm")
         NewForm(UASInterface.HumGenerator.VDS)
         f.comboCOMMPORT.SelectedItem = "Serial port (/dev/ttyS70)"
         f.btnCONNECT.PerformClick()
         Assert.True(f.MyEurotherm.Connected)
         AddRows({"6", "22.5", "0.5"}, {"7", "24", "0.5"})
-        Answer(Sub() f.btnSTART.PerformClick())
-        Pump(Function() Said().Contains("write 2 = 225"))
+        StandIn.Answer(Sub() f.btnSTART.PerformClick())
+        Pump(Function() Dev.Said().Contains("write 2 = 225"))
         Assert.Empty(Outs())
         ' Settling takes 100 settled ticks (50 s): start the count near its end
         f.TempSettledCounter = 95
         Pump(Function() Outs().Length > 0)
         Assert.Equal({"6"}, Outs())
-        Answer(Sub() f.btnSTOP.PerformClick())
+        StandIn.Answer(Sub() f.btnSTOP.PerformClick())
         Pump(Function() f.MyProfile.State = frmPROFILING.ProfState.IDLE And Not f.MyEurotherm.Bgw.IsBusy)
     End Sub
 
     <Fact>
     Public Sub Dg4ProfileAndManualModeSendDgLines()
-        Device(72, "dg4")
+        Dev = New StandIn(72, "dg4")
         NewForm(UASInterface.HumGenerator.DG4, {"4", "0.5"})
         f.comboCOMMPORT.SelectedItem = "Serial port (/dev/ttyS72)"
         f.btnCONNECT.PerformClick()
-        Answer(Sub() f.btnSTART.PerformClick())
-        Pump(Function() Said().Contains("""DG:04"""))
-        Answer(Sub() f.btnSTOP.PerformClick())
+        StandIn.Answer(Sub() f.btnSTART.PerformClick())
+        Pump(Function() Dev.Said().Contains("""DG:04"""))
+        StandIn.Answer(Sub() f.btnSTOP.PerformClick())
         Pump(Function() f.MyProfile.State = frmPROFILING.ProfState.IDLE)
         Using m As New frmMANUAL
             m.Show()
             m.comboHUM.SelectedIndex = 2
-            Answer(Sub() m.btnSETHUM.PerformClick())
-            Pump(Function() Said().Contains("""DG:02"""))
+            StandIn.Answer(Sub() m.btnSETHUM.PerformClick())
+            Pump(Function() Dev.Said().Contains("""DG:02"""))
             Assert.Equal("-60", f.MyProfile.PointHumidity)
         End Using
     End Sub
@@ -140,63 +133,12 @@ Public Class ProfilingTests
     End Function
 
     ' Runs Act, answering each message box it opens with Yes
-    Private Shared Sub Answer(Act As Action)
-        Using t As New Windows.Forms.Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   For Each m In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                       m.DialogResult = DialogResult.Yes
-                                   Next
-                               End Sub
-            t.Start()
-            Act()
-        End Using
-    End Sub
-
     Private Shared Sub Pump(Ms As Integer)
-        Dim sw = Stopwatch.StartNew
-        Do While sw.ElapsedMilliseconds < Ms
-            Application.DoEvents()
-            Thread.Sleep(20)
-        Loop
+        StandIn.Pump(Function() False, Ms / 1000)
     End Sub
 
     Private Shared Sub Pump(Cond As Func(Of Boolean))
-        Dim sw = Stopwatch.StartNew
-        Do Until Cond()
-            Assert.True(sw.ElapsedMilliseconds < 20000, "timed out")
-            Application.DoEvents()
-            Thread.Sleep(20)
-        Loop
+        Assert.True(StandIn.Pump(Cond, 20), "timed out")
     End Sub
-
-    ' socat pair /dev/ttyS(n) - /dev/ttyS(n+1), with the device stand-in on the second end
-    Private Sub Device(n As Integer, Mode As String)
-        Dim Root = AppDomain.CurrentDomain.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(Root, "stubs"))
-            Root = Path.GetDirectoryName(Root.TrimEnd("/"c))
-        Loop
-        Start("socat", $"pty,raw,echo=0,link=/dev/ttyS{n} pty,raw,echo=0,link=/dev/ttyS{n + 1}")
-        Pump(Function() File.Exists($"/dev/ttyS{n + 1}"))
-        Start("mono", Path.Combine(Root, "stubs", "Devices", "bin", "Debug", "net48", "Devices.exe") & $" {Mode} /dev/ttyS{n + 1}")
-        Pump(Function() Said().Contains("running"))
-    End Sub
-
-    Private Sub Start(Exe As String, Args As String)
-        Dim p As New Process With {.StartInfo = New ProcessStartInfo(Exe, Args) With {.UseShellExecute = False, .RedirectStandardOutput = True}}
-        AddHandler p.OutputDataReceived, Sub(s, e)
-                                             SyncLock Lines
-                                                 If e.Data IsNot Nothing Then Lines.Add(e.Data)
-                                             End SyncLock
-                                         End Sub
-        p.Start()
-        p.BeginOutputReadLine()
-        Procs.Add(p)
-    End Sub
-
-    Private Function Said() As String
-        SyncLock Lines
-            Return String.Join(vbLf, Lines)
-        End SyncLock
-    End Function
 
 End Class

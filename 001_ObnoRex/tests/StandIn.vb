@@ -2,35 +2,49 @@ Imports System.Diagnostics
 Imports System.IO
 
 ''' <summary>
-''' A socat pty pair, /dev/ttySn for the program and /dev/ttyS(n+1) for the device, with the
-''' device stand-in (stubs/Devices, e.g. mode "rtu", "optidew", "s4000") on the second end.
-''' Send writes a line to its stdin and returns the next printed line holding Answer. Dispose
-''' ends both.
+''' The device stand-in (stubs/Devices, e.g. mode "rtu", "optidew", "s4000", "tcp"), on the second
+''' end of a socat pty pair, /dev/ttySn for the program and /dev/ttyS(n+1) for the device, or alone.
+''' Send writes a line to its stdin and returns the next printed line holding Answer; Said is all
+''' it has printed. Dispose ends both.
 ''' </summary>
 Public Class StandIn
     Implements IDisposable
 
-    Public ReadOnly Port As String
-    Private ReadOnly Dev As String
-    Private ReadOnly Socat, Device As Process
+    ''' <summary>The repository folder, above the test output.</summary>
+    Public Shared ReadOnly Root As String = FindRoot(AppDomain.CurrentDomain.BaseDirectory)
+    Public ReadOnly Port, Dev As String
+    Private ReadOnly Socat As Process
+    Private Device As Process
     Private ReadOnly Out As New Concurrent.BlockingCollection(Of String)
+    Private ReadOnly Log As New Text.StringBuilder
 
-    Public Sub New(n As Integer, Mode As String)
+    Public Sub New(n As Integer, Mode As String, Optional Extra As String = "")
         Port = "/dev/ttyS" & n
         Dev = "/dev/ttyS" & (n + 1)
+        ' socat, killed, leaves its links behind.
+        File.Delete(Port)
+        File.Delete(Dev)
         Socat = Process.Start(New ProcessStartInfo("socat", $"pty,raw,echo=0,link={Port} pty,raw,echo=0,link={Dev}") With {.UseShellExecute = False})
-        Dim sw = Stopwatch.StartNew
-        Do Until (File.Exists(Port) And File.Exists(Dev)) Or sw.ElapsedMilliseconds > 5000
-            Threading.Thread.Sleep(50)
-        Loop
-        Dim Root = AppDomain.CurrentDomain.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(Root, "stubs"))
-            Root = Path.GetDirectoryName(Root)
-        Loop
-        Dim Exe = Path.Combine(Root, "stubs", "Devices", "bin", "Debug", "net48", "Devices.exe")
-        Device = Process.Start(New ProcessStartInfo("mono", $"""{Exe}"" {Mode} {Dev}") With {
+        Pump(Function() File.Exists(Port) And File.Exists(Dev), 5)
+        Start($"{Mode} {Dev} {Extra}")
+    End Sub
+
+    ''' <summary>The stand-in alone, e.g. Mode "tcp" with Args the port.</summary>
+    Public Sub New(Mode As String, Args As String)
+        Start($"{Mode} {Args}")
+    End Sub
+
+    Private Sub Start(Args As String)
+        ' The stand-in built in the same configuration as the tests
+        Dim Config = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)).Parent.Name
+        Dim Exe = Path.Combine(Root, "stubs", "Devices", "bin", Config, "net48", "Devices.exe")
+        Device = Process.Start(New ProcessStartInfo("mono", $"""{Exe}"" {Args}") With {
             .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
-        AddHandler Device.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then Out.Add(e.Data)
+        AddHandler Device.OutputDataReceived, Sub(s, e)
+                                                  If e.Data Is Nothing Then Exit Sub
+                                                  SyncLock Log : Log.Append(e.Data).Append(vbLf) : End SyncLock
+                                                  Out.Add(e.Data)
+                                              End Sub
         Device.BeginOutputReadLine()
         Try
             Next_("running")
@@ -39,6 +53,42 @@ Public Class StandIn
             Throw
         End Try
     End Sub
+
+    ''' <summary>Pumps messages until Cond holds (True) or Secs pass (False).</summary>
+    Public Shared Function Pump(Cond As Func(Of Boolean), Optional Secs As Double = 15) As Boolean
+        Dim Sw = Stopwatch.StartNew
+        Do
+            Application.DoEvents()
+            If Cond() Then Return True
+            Threading.Thread.Sleep(20)
+        Loop While Sw.Elapsed.TotalSeconds < Secs
+        Return False
+    End Function
+
+    ''' <summary>Runs Act, answering each message box it opens with Yes; returns their texts.</summary>
+    Public Shared Function Answer(Act As Action) As String
+        Dim Texts As String = ""
+        Dim t As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each m In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                   For Each fi In m.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String))
+                                       Texts &= fi.GetValue(m) & vbLf
+                                   Next
+                                   m.DialogResult = DialogResult.Yes
+                               Next
+                           End Sub
+        t.Start()
+        Act()
+        t.Dispose()
+        Return Texts
+    End Function
+
+    Private Shared Function FindRoot(Dir As String) As String
+        Do Until Directory.Exists(Path.Combine(Dir, "stubs"))
+            Dir = Path.GetDirectoryName(Dir.TrimEnd("/"c))
+        Loop
+        Return Dir
+    End Function
 
     ''' <summary>
     ''' Under dotnet test, Application.StartupPath is the SDK's test host folder, not the output
@@ -70,6 +120,12 @@ Public Class StandIn
         Return Next_(Answer)
     End Function
 
+    Public Function Said() As String
+        SyncLock Log
+            Return Log.ToString
+        End SyncLock
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each p In {Device, Socat}
             Try
@@ -78,7 +134,9 @@ Public Class StandIn
             Catch
             End Try
         Next
-        File.Delete(Port)
-        File.Delete(Dev)
+        If Port IsNot Nothing Then
+            File.Delete(Port)
+            File.Delete(Dev)
+        End If
     End Sub
 End Class
