@@ -1,6 +1,3 @@
-using System;
-using System.Reflection;
-using System.Reflection.Emit;
 using System.Windows.Forms;
 
 namespace AxMBSLAVEV7Lib;
@@ -16,16 +13,8 @@ public partial class AxMbSlaveV7
 
     private void UseStandIn()
     {
-        try
-        {
-            using (var key = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(@"CLSID\{c6deb275-0ba7-11d7-8a5c-000476323c57}"))
-                if (key != null) return;
-        }
-        catch (Exception)
-        {
-        }
-
-        ocx = (MBSLAVEV7Lib._DMbSlaveV7)Activator.CreateInstance(Type.GetType("ModbusControls.ModbusSlave, ModbusControls", true));
+        ocx = (MBSLAVEV7Lib._DMbSlaveV7)ModbusControls.Hosting.CreateUnlessRegistered("{c6deb275-0ba7-11d7-8a5c-000476323c57}", "ModbusControls.ModbusSlave, ModbusControls");
+        if (ocx == null) return;
         standIn = true;
         eventMulticaster = new AxMbSlaveV7EventMulticaster(this);
         var events = (MBSLAVEV7Lib._DMbSlaveV7Events_Event)ocx;
@@ -47,13 +36,7 @@ public partial class AxMbSlaveV7
             return;
         }
 
-        var method = new DynamicMethod("SetVisibleCore", null, new[] { typeof(Control) }, typeof(Control), true);
-        ILGenerator il = method.GetILGenerator();
-        il.Emit(OpCodes.Ldarg_0);
-        il.Emit(OpCodes.Ldc_I4_0);
-        il.Emit(OpCodes.Call, typeof(Control).GetMethod("SetVisibleCore", BindingFlags.Instance | BindingFlags.NonPublic));
-        il.Emit(OpCodes.Ret);
-        method.Invoke(null, new object[] { this });
+        ModbusControls.Hosting.Hide(this);
     }
 
     /// <summary>

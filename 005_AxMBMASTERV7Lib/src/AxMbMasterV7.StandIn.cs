@@ -1,6 +1,3 @@
-using System;
-using System.Reflection;
-using System.Reflection.Emit;
 using System.Windows.Forms;
 
 namespace AxMBMASTERV7Lib;
@@ -16,16 +13,8 @@ public partial class AxMbMasterV7
 
     private void UseStandIn()
     {
-        try
-        {
-            using (var key = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(@"CLSID\{1a353cc6-0536-11d7-8a5c-000476323c57}"))
-                if (key != null) return;
-        }
-        catch (Exception)
-        {
-        }
-
-        ocx = (MBMASTERV7Lib._DMbMasterV7)Activator.CreateInstance(Type.GetType("ModbusControls.ModbusMaster, ModbusControls", true));
+        ocx = (MBMASTERV7Lib._DMbMasterV7)ModbusControls.Hosting.CreateUnlessRegistered("{1a353cc6-0536-11d7-8a5c-000476323c57}", "ModbusControls.ModbusMaster, ModbusControls");
+        if (ocx == null) return;
         standIn = true;
         eventMulticaster = new AxMbMasterV7EventMulticaster(this);
         var events = (MBMASTERV7Lib._DMbMasterV7Events_Event)ocx;
@@ -49,13 +38,7 @@ public partial class AxMbMasterV7
             return;
         }
 
-        var method = new DynamicMethod("SetVisibleCore", null, new[] { typeof(Control) }, typeof(Control), true);
-        ILGenerator il = method.GetILGenerator();
-        il.Emit(OpCodes.Ldarg_0);
-        il.Emit(OpCodes.Ldc_I4_0);
-        il.Emit(OpCodes.Call, typeof(Control).GetMethod("SetVisibleCore", BindingFlags.Instance | BindingFlags.NonPublic));
-        il.Emit(OpCodes.Ret);
-        method.Invoke(null, new object[] { this });
+        ModbusControls.Hosting.Hide(this);
     }
 
     /// <summary>
