@@ -130,11 +130,7 @@ Public Module moduleGLOBAL
 
     ''' <summary>Each port as "description (PORT)"; callers take the name between the brackets.</summary>
     Public Function GetPortsList() As List(Of String)
-        Dim ports As New List(Of String)
-        For Each p In IO.Ports.SerialPort.GetPortNames().OrderBy(Function(n) n)
-            ports.Add("Serial port (" & p & ")")
-        Next
-        Return ports
+        Return UASInterface.modBUS.GetPorts().OrderBy(Function(p) p).ToList
     End Function
 
     Public Function CompileAndRunCode(code As String, regs() As UShort, params() As String) As Object
