@@ -342,6 +342,9 @@ Partial Public Class FormMAIN
         gridLIVE.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
         ' At least one row is always created.
         If maxrow = 0 Then maxrow = 1
+        ' Mono applies no AutoSizeRowsMode and draws no text in a cell less than 4 px taller than
+        ' its font, so the rows start tall enough for the value font.
+        gridLIVE.RowTemplate.Height = gridLIVE.Columns(1).DefaultCellStyle.Font.Height + 4
         gridLIVE.Rows.Add(maxrow)
 
         'enable double buffering to fix flickering

@@ -324,7 +324,7 @@ Partial Class frmCHARTOPTIONS
         Me.mnuSERIES.Dock = System.Windows.Forms.DockStyle.None
         Me.mnuSERIES.Font = New System.Drawing.Font("Segoe UI Semibold", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mnuSERIES.GripMargin = New System.Windows.Forms.Padding(3)
-        Me.mnuSERIES.GripStyle = System.Windows.Forms.ToolStripGripStyle.Visible
+        Me.mnuSERIES.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.mnuSERIES.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.menuSERIES})
         Me.mnuSERIES.Location = New System.Drawing.Point(87, 15)
         Me.mnuSERIES.Margin = New System.Windows.Forms.Padding(3)

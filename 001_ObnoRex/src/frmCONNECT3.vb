@@ -773,11 +773,11 @@ EarlyExit:
     End Sub
 
     ''' <summary>
-    ''' The name and the IP octets are kept mutually exclusive. Each clear fires the other box's
-    ''' handler, but the chain stops at boxes that are already empty because TextChanged fires only
-    ''' on a real change.
+    ''' The name and the IP octets are kept mutually exclusive. A box clears the others only when
+    ''' it holds text, so the clears they fire back leave it alone.
     ''' </summary>
     Private Sub txtPCNAME_TextChanged(sender As Object, e As EventArgs) Handles txtPCNAME.TextChanged
+        If txtPCNAME.Text = "" Then Exit Sub
         txtIP1.Text = ""
         txtIP2.Text = ""
         txtIP3.Text = ""
@@ -785,19 +785,19 @@ EarlyExit:
     End Sub
 
     Private Sub txtIP1_TextChanged(sender As Object, e As EventArgs) Handles txtIP1.TextChanged
-        txtPCNAME.Text = ""
+        If txtIP1.Text <> "" Then txtPCNAME.Text = ""
     End Sub
 
     Private Sub txtIP2_TextChanged(sender As Object, e As EventArgs) Handles txtIP2.TextChanged
-        txtPCNAME.Text = ""
+        If txtIP2.Text <> "" Then txtPCNAME.Text = ""
     End Sub
 
     Private Sub txtIP3_TextChanged(sender As Object, e As EventArgs) Handles txtIP3.TextChanged
-        txtPCNAME.Text = ""
+        If txtIP3.Text <> "" Then txtPCNAME.Text = ""
     End Sub
 
     Private Sub txtIP4_TextChanged(sender As Object, e As EventArgs) Handles txtIP4.TextChanged
-        txtPCNAME.Text = ""
+        If txtIP4.Text <> "" Then txtPCNAME.Text = ""
     End Sub
 
     Private Sub btnREFRESHPORTS_Click(sender As Object, e As EventArgs) Handles btnREFRESHPORTS.Click
@@ -923,7 +923,7 @@ EarlyExit:
 
     End Sub
 
-    Private Sub lblDOWNLOAD_Click(sender As Object, e As EventArgs)
+    Private Sub lblDOWNLOAD_Click(sender As Object, e As EventArgs) Handles lblDOWNLOAD2.Click
         Try
             System.Diagnostics.Process.Start("http://www.galvedor.example/uk/support/sware-downloads.php")
         Catch ex As Exception

@@ -111,8 +111,11 @@ Public Module moduleGLOBAL
     End Sub
 
     Public Sub EWriterHelp(topic As String)
+        Dim HelpFile As String = IO.Path.Combine(Application.StartupPath, "help.chm")
         Try
-            Help.ShowHelp(Nothing, IO.Path.Combine(Application.StartupPath, "help.chm"), HelpNavigator.TopicId, topic)
+            ' Mono's ShowHelp returns quietly when the file is missing.
+            If Not IO.File.Exists(HelpFile) Then Throw New IO.FileNotFoundException(HelpFile)
+            Help.ShowHelp(Nothing, HelpFile, HelpNavigator.TopicId, topic)
         Catch ex As Exception
             MsgBox("Help is not available.", MsgBoxStyle.Exclamation, MYTITLE)
         End Try

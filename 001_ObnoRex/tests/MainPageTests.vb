@@ -115,9 +115,22 @@ Public Class MainPageTests
             GetType(FormMAIN).GetMethod("MainAcquisitionReceived", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {D, New DataTable, New String() {}})
             ' Layout "1:0,0": label, value and unit of property 1 from grid column 0 of row 0.
             Assert.Equal({"Dew point", "10.0", "°C"}, {0, 1, 2}.Select(Function(c) CStr(MainForm.gridLIVE.Item(c, 0).Value)))
+            ' Mono draws a cell's text only in a row at least 4 px taller than its font.
+            Assert.True(MainForm.gridLIVE.Rows(0).Height >= MainForm.gridLIVE.Columns(1).DefaultCellStyle.Font.Height + 4)
         Finally
             MainForm.Hide()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConnectWindow_NameTypedAfterAnIpAddressKeepsItsFirstCharacter()
+        Using F As New frmCONNECT3
+            F.txtIP1.Text = "127" : F.txtIP4.Text = "1"
+            F.txtPCNAME.Text = "l"
+            Assert.Equal({"l", "", ""}, {F.txtPCNAME.Text, F.txtIP1.Text, F.txtIP4.Text})
+            F.txtIP1.Text = "1"
+            Assert.Equal({"", "1"}, {F.txtPCNAME.Text, F.txtIP1.Text})
+        End Using
     End Sub
 
     <Fact>
