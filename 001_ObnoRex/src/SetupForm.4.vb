@@ -264,15 +264,14 @@ Partial Public Class SetupForm
                 ReadOnlyPage = PageDetails(SelPage).ReadOnlyPage
 
                 If PageDetails(SelPage).BlockReader IsNot Nothing Then
-                    ' BlockReader holds "start|length|end". MaxIndex counts blocks by integer
-                    ' division, e.g. "100|10|150" gives (150 - 100) \ 10 + 1 = 6. A length of 0
-                    ' throws.
+                    ' BlockReader holds "start|length|end". MaxIndex is the last block's index,
+                    ' e.g. "100|10|150" gives (150 - 100) \ 10 = 5. A length of 0 throws.
                     Dim BlockReaderVal = PageDetails(SelPage).BlockReader.Split("|"c)
                     MyBlockReader.StartReg = CInt(BlockReaderVal(0))
                     MyBlockReader.BlockLength = CInt(BlockReaderVal(1))
                     MyBlockReader.EndReg = CInt(BlockReaderVal(2))
                     MyBlockReader.BlockReaderIndex = 0
-                    MyBlockReader.MaxIndex = (MyBlockReader.EndReg - MyBlockReader.StartReg) \ MyBlockReader.BlockLength + 1
+                    MyBlockReader.MaxIndex = (MyBlockReader.EndReg - MyBlockReader.StartReg) \ MyBlockReader.BlockLength
                     btnSTEPBACK.Enabled = False
                     btnSTEPFORWARD.Enabled = True
                     lblBLOCKLABEL.Visible = True

@@ -257,7 +257,8 @@ Partial Public Class SetupForm
         Dim ErrorFound As Boolean = False
         Dim ThisErrorCode As classModBUSV2.ErrCode
 
-        Dim RegN As UInt16 = GetRegNumber(Rules)
+        ' The page names the first block's registers; the block shown is read that far on.
+        Dim RegN As UInt16 = GetRegNumber(Rules) + MyBlockReader.BlockReaderIndex * MyBlockReader.BlockLength
         Dim regT As UASInterface.RegType = classXMLReader.GetRegType(Rules.Split(".")(1))  'S8MF.Rxxx.RxxRWALL    note last "." and the number are reg type
 
         Dim myword As UInt16

@@ -76,6 +76,8 @@ Public Class frmOPTIONS
         Setup.Tag = Page.PageName
         Setup.lblTITLE.Text = Page.PageName
         Setup.BuildPage(MyDeviceInterface.MyDeviceDescription.SetupPages, Page.PageName)
+        ' Read once, filling the Adjust column, so that Apply writes only what is edited.
+        Setup.RefreshProperties(True)
         Setup.Show()
         Hide()
     End Sub

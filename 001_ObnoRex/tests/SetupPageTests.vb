@@ -26,15 +26,16 @@ Public Class SetupPageTests
 
     <Fact>
     Public Sub SettingsPageAppliesTextBoxComboAndButton()
-        Dim f = OpenPage(0)
-        f.RefreshProperties(True)
+        Dev.Send("set 23 0")
+        Dim f = ViaHub(0)
         Dim alarm As TextBox = f.ToolPanel.GetControlFromPosition(2, 1)
         alarm.Text = "45.5"
-        CType(f.ToolPanel.GetControlFromPosition(2, 4), ComboBox).SelectedIndex = 1
-        StandIn.Answer(Sub() f.btnAPPLY.PerformClick())
-        Assert.Equal(New UShort() {455, 121, 122, 1}, Regs(20, 4))
+        ' Only the edited value is written, and the page reads back
+        Assert.Equal({"20 = 455"}, Writes(Sub() StandIn.Answer(Sub() f.btnAPPLY.PerformClick())))
         Assert.Equal("45.5", f.ToolPanel.GetControlFromPosition(1, 1).Text)
         Assert.Equal("Values applied and read back OK", f.statusLABEL.Text)
+        CType(f.ToolPanel.GetControlFromPosition(2, 4), ComboBox).SelectedIndex = 1
+        Assert.Equal({"23 = 1"}, Writes(Sub() StandIn.Answer(Sub() f.btnAPPLY.PerformClick())))
 
         ' Out of the input's limits: refused with the code's message, nothing written
         alarm.Text = "150"
@@ -47,13 +48,15 @@ Public Class SetupPageTests
     End Sub
 
     <Fact>
-    Public Sub CalibrationTableCellIsWritten()
-        Dim f = OpenPage(1)
-        f.RefreshProperties()
+    Public Sub CalibrationTableCellIsWrittenToTheBlockShown()
+        Dim f = ViaHub(1)
         Assert.Equal("13.1", GetCell(1, 2, f.gridTABLE))
+        ' Six points in blocks of three: Forward stops at the second block
+        f.btnSTEPFORWARD.PerformClick()
+        Assert.False(f.btnSTEPFORWARD.Enabled)
+        Assert.Equal({"13.7", "14.0"}, {GetCell(1, 2, f.gridTABLE), GetCell(2, 2, f.gridTABLE)})
         f.gridTABLE(1, 2).Value = "55.5"
-        StandIn.Answer(Sub() f.btnAPPLY.PerformClick())
-        Assert.Equal(New UShort() {130, 555, 132}, Regs(30, 3))
+        Assert.Equal({"37 = 555"}, Writes(Sub() StandIn.Answer(Sub() f.btnAPPLY.PerformClick())))
         Assert.Equal("55.5", GetCell(1, 2, f.gridTABLE))
     End Sub
 
@@ -92,8 +95,26 @@ Public Class SetupPageTests
     Private Function WriteAll(f As SetupForm, Cells() As String, Values() As String) As String()
         f.DrawTable(New UASInterface.Input With {.TableColumnHeaders = {"", "v"}, .TableRowHeaders = Values, .TableColumnCells = {Cells}, .WriteAll = True}, False)
         For r = 1 To Values.Length : f.gridTABLE(1, r).Value = Values(r - 1) : Next
+        Return Writes(Sub() Assert.True(Invoke(f, "WriteAllTable")))
+    End Function
+
+    ''' <summary>Opens setup page Index from its tile on the hub, which reads it.</summary>
+    Private Function ViaHub(Index As Integer) As SetupForm
+        Dim Hub As New frmOPTIONS
+        Forms.Add(Hub)
+        Hub.Show()
+        ' Tile 0 is the main page.
+        CType(Hub.flowMENU.Controls(Index + 1), ObnoRex.MenuItem).MyButton.PerformClick()
+        Dim f = Application.OpenForms.OfType(Of SetupForm).Last
+        Forms.Add(f)
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>The writes the stand-in logs while Act runs, as "reg = value".</summary>
+    Private Function Writes(Act As Action) As String()
         Dim Mark = Dev.Said().Length
-        Assert.True(Invoke(f, "WriteAllTable"))
+        Act()
         Return Dev.Said().Substring(Mark).Split({vbLf}, StringSplitOptions.None).Where(Function(l) l.Contains(" write ")).Select(Function(l) l.Substring(l.IndexOf(" write ") + 7)).ToArray
     End Function
 
