@@ -37,7 +37,8 @@ Public Class frmMAIN_INTERACTIVE
             Exit Sub
         End If
         For Each R As DataGridViewRow In gridITEMS.Rows
-            R.Cells(2).Value = Regs(R.Cells(1).Value)
+            ' As text, so that the cell keeps what is typed for the check in btnWRITE_Click.
+            R.Cells(2).Value = CStr(Regs(R.Cells(1).Value))
         Next
         Status("Read successful", Color.DarkGreen)
     End Sub

@@ -488,10 +488,9 @@ Public Class frmmodBUSSLAVE
                 If ret Then txtREG3000.ForeColor = Color.Black
                 ret = UpdateReg3001(MyData1(3001))
                 If ret Then txtREG3001.ForeColor = Color.Black
-            Else
-                MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MYTITLE)
             End If
         End If
+        If ErrMsg <> "" Then MsgBox(ErrMsg, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MYTITLE)
 
     End Sub
 

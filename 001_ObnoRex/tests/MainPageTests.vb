@@ -205,6 +205,13 @@ Public Class MainPageTests
                 MainForm.InteractiveForm.btnWRITE.PerformClick()
                 Assert.True(StandIn.Pump(Function() CStr(G.Rows(0).Cells(2).Value) = "470" AndAlso CStr(G.Rows(1).Cells(2).Value) = "30"))
                 Assert.Contains("write 21 = 30", Rig.Said())
+                ' Typed text that is no value is refused with the form's message, and nothing is written
+                Dim Said = Rig.Said().Length
+                G.BeginEdit(True)
+                G.EditingControl.Text = "abc"
+                Assert.Contains("Invalid or no value entered.", StandIn.Answer(Sub() MainForm.InteractiveForm.btnWRITE.PerformClick()))
+                StandIn.Pump(Function() False, 1)
+                Assert.DoesNotContain(" write ", Rig.Said().Substring(Said))
                 MainForm.InteractiveForm.Close()
             End Sub)
     End Sub

@@ -45,6 +45,7 @@ Public Class ModbusTcpTests
                 If r = 0 Then Throw New IO.IOException("closed")
                 n += r
             Loop Until n >= 9 AndAlso n >= 6 + buf(5)
+            If buf(7) >= &H80 Then Throw New ProtocolViolationException("exception " & buf(8))
             Return Enumerable.Range(0, If(buf(7) = 3, buf(8) \ 2, 0)).Select(Function(i) CUShort(buf(9 + 2 * i) * 256 + buf(10 + 2 * i))).ToArray()
         End Using
     End Function
@@ -96,6 +97,10 @@ Public Class ModbusTcpTests
             Mb(SlavePort, 6, 0, 7, &H10, &HE1)
             Assert.True(StandIn.Pump(Function() slave.MasterMsg.Text = "Write hold'reg. 7 with 4321 - DONE"))
             Assert.Equal(Seq(4321, 1), Mb(DevPort, 3, 0, 7, 0, 1))
+            ' A write to a register the slave doesn't serve is refused and goes no further
+            Assert.Equal("exception 2", Assert.Throws(Of ProtocolViolationException)(Sub() Mb(SlavePort, 6, &H17, &H70, 0, 1)).Message)
+            StandIn.Pump(Function() False, 1.5)
+            Assert.DoesNotContain("6000", Dev.Said())
             ' Registers 3000/3001 choose the user-defined block: 20, 3 registers
             Mb(SlavePort, 6, &HB, &HB8, 0, 20)
             Assert.True(StandIn.Pump(Function() slave.txtREG3000.Text = "20"))

@@ -87,7 +87,8 @@ namespace ModbusControls
                     reply[5] = (byte)(pdu.Length + 1);
                     pdu.CopyTo(reply, 7);
                     stream.Write(reply, 0, reply.Length);
-                    Raise(listener, () =>
+                    // A refused request (an exception reply) is no transaction of the slave's.
+                    if ((pdu[0] & 0x80) == 0) Raise(listener, () =>
                     {
                         if (written != 0) DataWrittenFromMaster?.Invoke(written);
                         received = request;
