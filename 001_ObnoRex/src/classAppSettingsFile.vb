@@ -385,7 +385,7 @@ Public Class classAppSettingsFile
     End Function
 
     ''' <summary>
-    ''' Works on the file only. GetElementsByTagName searches the whole document, so zero or
+    ''' Writes the file, then the loaded settings. GetElementsByTagName searches the whole document, so zero or
     ''' several &lt;vds&gt; elements anywhere leave the file unchanged and return False.
     ''' </summary>
     Public Function UpdateVDSDps(ByVal Dps As String) As Boolean
@@ -400,6 +400,8 @@ Public Class classAppSettingsFile
             If AllNodes.Count = 1 Then
                 AllNodes(0).InnerText = Dps
                 Doc.Save(FilePath)
+                ' The loaded settings follow the file, so the list is offered again this session.
+                MyAppSettings.profiling.vds = Dps
                 Return True
             Else
                 Return False
@@ -425,6 +427,7 @@ Public Class classAppSettingsFile
             If AllNodes.Count = 1 Then
                 AllNodes(0).InnerText = Dps
                 Doc.Save(FilePath)
+                MyAppSettings.profiling.dg4 = Dps
                 Return True
             Else
                 Return False

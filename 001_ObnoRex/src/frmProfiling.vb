@@ -1239,11 +1239,11 @@ Public Class frmPROFILING
         Dim message As String = ""
         Select Case Me.HumGenType
             Case UASInterface.HumGenerator.VDS
-                Dim dps As String = InputBox("Enter new VDS dewpoints separated by a space." & Chr(13) & _
+                Dim dps As String = InputBox("Enter new VDS dewpoints separated by |." & Chr(13) & _
                 "Current dewpoints shown below." & Chr(13) & Chr(13) & _
-                "You must enter at least 13 dewpoints.", MYTITLE, String.Join(" ", Me.VDSDps))
+                "You must enter at least 13 dewpoints.", MYTITLE, String.Join("|", Me.VDSDps))
                 If dps = "" Then Exit Sub
-                Dim NewDps() As String = dps.Split(" "c)
+                Dim NewDps() As String = dps.Split("|"c)
                 ' UBound < 12 means fewer than 13 entries, the same minimum frmPROFILING_Load
                 ' checks for.
                 If UBound(NewDps) < 12 Then
@@ -1252,7 +1252,7 @@ Public Class frmPROFILING
                     ' Existing rows are cleared because their combo items hold the old labels.
                     ' Entries are stored joined with "|", the separator frmPROFILING_Load splits
                     ' on.
-                    Me.VDSDps = dps.Split(" ").ToList 'Delimit on " "
+                    Me.VDSDps = dps.Split("|").ToList 'Delimit on "|"
                     Me.gridPROFILE.Rows.Clear()
                     ' And write them to disk
                     If MyUserSettings.UpdateVDSDps(String.Join("|", Me.VDSDps)) Then
@@ -1263,15 +1263,15 @@ Public Class frmPROFILING
 
                 End If
             Case UASInterface.HumGenerator.DG4
-                Dim dps As String = InputBox("Enter new DG-4 dewpoints separated by a space." & Chr(13) & _
+                Dim dps As String = InputBox("Enter new DG-4 dewpoints separated by |." & Chr(13) & _
                 "Current dewpoints shown below." & Chr(13) & Chr(13) & _
-                "You must enter at least 11 dewpoints.", MYTITLE, String.Join(" ", Me.DG4Dps))
+                "You must enter at least 11 dewpoints.", MYTITLE, String.Join("|", Me.DG4Dps))
                 If dps = "" Then Exit Sub
-                Dim NewDps() As String = dps.Split(" "c)
+                Dim NewDps() As String = dps.Split("|"c)
                 If UBound(NewDps) < 10 Then
                     MsgBox("Not enough dewpoints entered. Miniumum is 11.", vbExclamation, MYTITLE)
                 Else ' We have enough dewpoints entered
-                    Me.DG4Dps = dps.Split(" ").ToList 'Delimit on " "
+                    Me.DG4Dps = dps.Split("|").ToList 'Delimit on "|"
                     Me.gridPROFILE.Rows.Clear()
                     ' And write them to disk
                     If MyUserSettings.UpdateDg4Dps(String.Join("|", Me.DG4Dps)) Then

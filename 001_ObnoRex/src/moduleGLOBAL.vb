@@ -97,6 +97,8 @@ Public Module moduleGLOBAL
             UASInterface.modBUS.Disconnect("")
         Catch ex As Exception
         End Try
+        ' The VDS outputs are zeroed and the ports set to input, as ShutDownIO does for safety.
+        If DigIO IsNot Nothing Then DigIO.ShutDownIO()
         AppLog("Session end", False)
         My.Settings.Save()
         Environment.Exit(0)

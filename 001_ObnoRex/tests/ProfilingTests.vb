@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.IO
 Imports System.Text.RegularExpressions
 
@@ -106,6 +107,38 @@ Public Class ProfilingTests
             Pump(Function() Dev.Said().Contains("""DG:02"""))
             Assert.Equal("-60", f.MyProfile.PointHumidity)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Dg4EditDpsLeavesAnUnchangedListAsItWas()
+        Dim Settings = Path.GetTempFileName, Was = MyUserSettings.FilePath
+        Try
+            Assert.True(MyUserSettings.CreateBlankFile(Settings))
+            MyUserSettings.FilePath = Settings
+            Dim Before = MyUserSettings.getAppSettingsXml(Settings).profiling.dg4
+            MyUserSettings.MyAppSettings.profiling.dg4 = Before
+            NewForm(UASInterface.HumGenerator.DG4)
+            ' OK on the list as the box offers it
+            Assert.Contains("DG-4 dewpoints saved.", StandIn.Answer(Sub() f.btnEDITDPS.PerformClick()))
+            Assert.Equal(Before, MyUserSettings.getAppSettingsXml(Settings).profiling.dg4)
+            Assert.Equal(Before, String.Join("|", f.DG4Dps))
+        Finally
+            MyUserSettings.FilePath = Was
+            File.Delete(Settings)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExitZeroesTheVdsOutputsAndSetsThePortsToInput()
+        ' DoExit ends the process, so Mono's C# shell runs it with the program loaded
+        Dim Bin = AppDomain.CurrentDomain.BaseDirectory, Script = Path.GetTempFileName
+        File.WriteAllText(Script, "var d = new ObnoRex.classDIO(); string r = """"; d.InitIO(ref r); d.SetDigital(6); ObnoRex.moduleGLOBAL.DigIO = d; ObnoRex.moduleGLOBAL.DoExit(false, null);")
+        Using P = Process.Start(New ProcessStartInfo("csharp", $"-r:""{Path.Combine(Bin, "ObnoRex.exe")}"" -r:""{Path.Combine(Bin, "MccDaq.dll")}"" -r:System.Windows.Forms.dll ""{Script}""") With {.UseShellExecute = False})
+            Assert.True(P.WaitForExit(60000))
+        End Using
+        File.Delete(Script)
+        Dim Log = File.ReadAllLines(DaqLog).Select(Function(l) l.Substring(l.IndexOf(" board ") + 9)).ToArray
+        Assert.Equal({"DOut FirstPortA 6 (0x06, direction DigitalOut)", "DOut FirstPortA 0 (0x00, direction DigitalOut)", "DConfigPort FirstPortA DigitalIn"}, Log.Skip(Log.Length - 3))
     End Sub
 
     ' Each row: the dew point list position, then the remaining columns' text
