@@ -76,8 +76,9 @@ Public Class frmOPTIONS
         Setup.Tag = Page.PageName
         Setup.lblTITLE.Text = Page.PageName
         Setup.BuildPage(MyDeviceInterface.MyDeviceDescription.SetupPages, Page.PageName)
-        ' Read once, filling the Adjust column, so that Apply writes only what is edited.
-        Setup.RefreshProperties(True)
+        ' Read once, filling the Adjust column, so that Apply writes only what is edited; a page
+        ' that turns Read off (the old Optidew's correction table) is not read.
+        If Setup.btnREAD.Enabled Then Setup.RefreshProperties(True)
         Setup.Show()
         Hide()
     End Sub

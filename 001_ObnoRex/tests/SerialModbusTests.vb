@@ -96,6 +96,52 @@ Public Class SerialModbusTests
         End Using
     End Sub
 
+    ' The old Optidew's correction table page: a table saved with "Use table" is registered in the
+    ' settings and corrects the dew point and temperature the main page reads; unticked, it doesn't.
+    <Fact>
+    Public Sub OptidewCorrectionTableCorrectsTheReadings()
+        Dim Settings = Path.GetTempFileName, Table = Path.GetTempFileName, Was = MyUserSettings.FilePath
+        File.Delete(Table)
+        Dim Hub As New frmOPTIONS
+        Using d As New StandIn(26, "optidew")
+            Try
+                MyTheme = New Theme
+                Assert.True(MyUserSettings.CreateBlankFile(Settings))
+                MyUserSettings.FilePath = Settings
+                MyUserSettings.MyAppSettings = MyUserSettings.getAppSettingsXml(Settings)
+                d.Send("set dp -8.3")
+                d.Send("set t 21.5")
+                Dim ui = Open("Optidew", d.Port)
+                Hub.Show()
+                CType(Hub.flowMENU.Controls(1), ObnoRex.MenuItem).MyButton.PerformClick()
+                Dim f = Application.OpenForms.OfType(Of SetupForm).Last
+                For Each Cell In {(1, 1, "-13.3"), (2, 1, "-8.3"), (3, 1, "20"), (4, 1, "21.5"), (1, 2, "20"), (2, 2, "20"), (3, 2, "30"), (4, 2, "30")}
+                    f.gridTABLE(Cell.Item1, Cell.Item2).Value = Cell.Item3
+                Next
+                f.chkUSECORRECTION.Checked = True
+                f.saveFile.FileName = Table
+                StandIn.Answer(Sub() f.btnSAVE.PerformClick())
+                Dim Optidew = MyUserSettings.getAppSettingsXml(Settings).devices.First(Function(x) x.id = "optidew").correctionfile
+                Assert.Equal({Table, "True"}, {Optidew.location, Optidew.use})
+                Dim Read = Function()
+                               Dim dt As New Data.DataTable, st() As String = Nothing
+                               Assert.Equal(ErrCode.OK, ui.ReadMainAcquisition(ui.MyDeviceDescription, dt, st))
+                               Return st.Take(2).Select(Function(r) String.Join("|", r.Split(vbTab).Take(2))).ToArray
+                           End Function
+                Assert.Equal({"Dew\Frost Point|-13.3", "Temperature|20.0"}, Read())
+                f.chkUSECORRECTION.Checked = False
+                Assert.Equal({"Dew\Frost Point|-8.3", "Temperature|21.5"}, Read())
+                ui.Disconnect()
+                Hub.Dispose()
+                f.Dispose()
+            Finally
+                MyUserSettings.FilePath = Was
+                File.Delete(Settings)
+                File.Delete(Table)
+            End Try
+        End Using
+    End Sub
+
     ' The S4000's 3-letter commands behind the driver: each main-page read fills the next float.
     <Fact>
     Public Sub S4000ReadsFillTheFloatRegisters()

@@ -65,7 +65,7 @@ Public Class StandIn
         Return False
     End Function
 
-    ''' <summary>Runs Act, answering each message box it opens with Yes (an InputBox with OK); returns their texts.</summary>
+    ''' <summary>Runs Act, answering each message box it opens with Yes (an InputBox with OK, a save dialog with Save); returns their texts.</summary>
     Public Shared Function Answer(Act As Action) As String
         Dim Texts As String = ""
         Dim t As New Windows.Forms.Timer With {.Interval = 100}
@@ -74,8 +74,13 @@ Public Class StandIn
                                    For Each fi In m.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String))
                                        Texts &= fi.GetValue(m) & vbLf
                                    Next
-                                   ' InputBox's plain form returns its text only on OK
-                                   m.DialogResult = If(m.GetType Is GetType(Form), DialogResult.OK, DialogResult.Yes)
+                                   If m.GetType.Name = "DialogForm" Then
+                                       ' A file dialog saves to the name the test gave it
+                                       m.Controls.OfType(Of Button).First(Function(x) x.Text = "Save").PerformClick()
+                                   Else
+                                       ' InputBox's plain form returns its text only on OK
+                                       m.DialogResult = If(m.GetType Is GetType(Form), DialogResult.OK, DialogResult.Yes)
+                                   End If
                                Next
                            End Sub
         t.Start()
