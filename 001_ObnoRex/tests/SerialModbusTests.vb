@@ -35,7 +35,8 @@ Public Class SerialModbusTests
     End Sub
 
     ' What the main page shows for known registers: signed and unsigned scaled values, a float,
-    ' single and multiple lookups with their alerts.
+    ' single and multiple lookups with their alerts, and a value that a VB expression of the device
+    ' file works out (compiled through stubs/vbnc).
     <Fact>
     Public Sub MainPageShowsTheHygrometerRegisters()
         Using d As New StandIn(26, "rtu")
@@ -48,7 +49,8 @@ Public Class SerialModbusTests
             Dim rows = String.Join(";", st).Replace(vbTab, "|")
             Assert.Equal("Dew point|-12.5|°C||;Temperature|21.5|°C||;Relative humidity|45.5|%RH||;Pressure|101.30|kPa||;" &
                          "Status|Warning||WARNING|Check sensor;Alarms|High humidity||WARNING|RH above alarm setpoint;" &
-                         "Alarms|Sensor contamination||CRITICAL|Clean or replace the sensor;Mode|Measuring|||;Firmware version|01.05|||", rows)
+                         "Alarms|Sensor contamination||CRITICAL|Clean or replace the sensor;Mode|Measuring|||;Firmware version|01.05|||;" &
+                         "Dew point depression|34.0|°C||", rows)
             ui.Disconnect()
         End Using
     End Sub
