@@ -121,14 +121,14 @@ Public Class classOPTIDEW
         End If
 
         Try
-            While IsNumeric((dt.Item(1, count + 1).Value)) And IsNumeric((dt.Item(2, count + 1).Value))
+            While count + 1 < dt.RowCount AndAlso (IsNumeric((dt.Item(1, count + 1).Value)) And IsNumeric((dt.Item(2, count + 1).Value)))
                 DpCorrectionTable.Rows.Add(dt.Item(1, count + 1).Value, dt.Item(2, count + 1).Value)
                 count += 1
             End While
 
             count = 0
 
-            While IsNumeric((dt.Item(3, count + 1).Value)) And IsNumeric((dt.Item(4, count + 1).Value))
+            While count + 1 < dt.RowCount AndAlso (IsNumeric((dt.Item(3, count + 1).Value)) And IsNumeric((dt.Item(4, count + 1).Value)))
                 TempCorrectionTable.Rows.Add(dt.Item(3, count + 1).Value, dt.Item(4, count + 1).Value)
                 count += 1
             End While

@@ -117,8 +117,12 @@ Public Class SerialModbusTests
                 Hub.Show()
                 CType(Hub.flowMENU.Controls(1), ObnoRex.MenuItem).MyButton.PerformClick()
                 Dim f = Application.OpenForms.OfType(Of SetupForm).Last
-                For Each Cell In {(1, 1, "-13.3"), (2, 1, "-8.3"), (3, 1, "20"), (4, 1, "21.5"), (1, 2, "20"), (2, 2, "20"), (3, 2, "30"), (4, 2, "30")}
+                For Each Cell In {(1, 1, "-13.3"), (2, 1, "-8.3"), (3, 1, "20"), (4, 1, "21.5")}
                     f.gridTABLE(Cell.Item1, Cell.Item2).Value = Cell.Item3
+                Next
+                ' Every other row filled too, reading as it should
+                For Row = 2 To 10
+                    For Col = 1 To 4 : f.gridTABLE(Col, Row).Value = CStr(28 + Row) : Next
                 Next
                 f.chkUSECORRECTION.Checked = True
                 f.saveFile.FileName = Table
