@@ -385,8 +385,9 @@ Public Class classAppSettingsFile
     End Function
 
     ''' <summary>
-    ''' Writes the file, then the loaded settings. GetElementsByTagName searches the whole document, so zero or
-    ''' several &lt;vds&gt; elements anywhere leave the file unchanged and return False.
+    ''' Writes the file, then the loaded settings. GetElementsByTagName searches the whole
+    ''' document, so zero or several &lt;vds&gt; elements anywhere leave the file unchanged and
+    ''' return False.
     ''' </summary>
     Public Function UpdateVDSDps(ByVal Dps As String) As Boolean
         Dim Doc As XmlDocument = New XmlDocument()
