@@ -165,6 +165,8 @@ Partial Public Class FormMAIN
             Next
         Next
 
+        ' Laying the grid out measures its auto-sized columns again, so a value that grew is shown whole.
+        gridLIVE.PerformLayout()
         ' Keeps the tool menu captions in step with the values just shown.
         If MyDeviceInterface.MyDeviceDescription.MainPage.Tools IsNot Nothing Then UpdateToolsMenu()
     End Sub

@@ -102,21 +102,29 @@ Public Class MainPageTests
         Assert.True(MyXML.ReadXML(Path.Combine(Base, "Devices", "s4000.xml"), MyDeviceInterface.MyDeviceDescription))
         Dim D = MyDeviceInterface.MyDeviceDescription
         Dim Regs(19) As UShort
-        Regs(0) = &H4120 ' dew point 10.0 as a float, high word first
-        ReDim D.FormattedOutputValues(UBound(D.DeviceProperties))
-        For i = 0 To UBound(D.DeviceProperties)
-            D.FormattedOutputValues(i) = MyDeviceInterface.GetFormattedProperty(D.DeviceProperties(i), Regs, D, 1)
-        Next
-        MyDeviceInterface.MyDeviceDescription = D
+        ' Formats the registers and hands them to the main page as the acquisition worker does.
+        Dim Receive = Sub(DewPointHighWord As UShort)
+                          Regs(0) = DewPointHighWord ' dew point as a float, high word first
+                          ReDim D.FormattedOutputValues(UBound(D.DeviceProperties))
+                          For i = 0 To UBound(D.DeviceProperties)
+                              D.FormattedOutputValues(i) = MyDeviceInterface.GetFormattedProperty(D.DeviceProperties(i), Regs, D, 1)
+                          Next
+                          MyDeviceInterface.MyDeviceDescription = D
+                          GetType(FormMAIN).GetMethod("MainAcquisitionReceived", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {D, New DataTable, New String() {}})
+                      End Sub
         MainForm = New FormMAIN
         MainForm.InitChart(D)
         MainForm.Show()
         Try
-            GetType(FormMAIN).GetMethod("MainAcquisitionReceived", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {D, New DataTable, New String() {}})
+            Receive(&H4120) ' 10.0
             ' Layout "1:0,0": label, value and unit of property 1 from grid column 0 of row 0.
             Assert.Equal({"Dew point", "10.0", "°C"}, {0, 1, 2}.Select(Function(c) CStr(MainForm.gridLIVE.Item(c, 0).Value)))
             ' Mono draws a cell's text only in a row at least 4 px taller than its font.
             Assert.True(MainForm.gridLIVE.Rows(0).Height >= MainForm.gridLIVE.Columns(1).DefaultCellStyle.Font.Height + 4)
+            ' A value that grows widens its column, so it is not cut short.
+            Receive(&HC1A0) ' -20.0
+            Assert.Equal("-20.0", CStr(MainForm.gridLIVE.Item(1, 0).Value))
+            Assert.True(MainForm.gridLIVE.Columns(1).Width >= MainForm.gridLIVE.Item(1, 0).PreferredSize.Width)
         Finally
             MainForm.Hide()
         End Try
