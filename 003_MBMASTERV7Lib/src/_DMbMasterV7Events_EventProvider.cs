@@ -310,11 +310,29 @@ namespace MBMASTERV7Lib
 		}
 
 		/// <summary>
-		/// Only suppresses finalization; sinks still advised stay so until their handlers are
-		/// removed.
+		/// Unadvises every sink still advised, releases the connection point and suppresses
+		/// finalization.
 		/// </summary>
 		public  void Dispose()
 		{
+			lock (this)
+			{
+				if ( m_ConnectionPoint != null )
+				{
+					if ( m_aEventSinkHelpers != null )
+					{
+						int count = m_aEventSinkHelpers.Count;
+						for (int i = 0; i < count; i++)
+						{
+							_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
+							m_ConnectionPoint.Unadvise(_DMbMasterV7Events_SinkHelper.m_dwCookie);
+						}
+						m_aEventSinkHelpers = null;
+					}
+					Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+				}
+			}
 			GC.SuppressFinalize(this);
 		}
 	}
