@@ -194,7 +194,25 @@ namespace MBSLAVEV7Lib
 
         public void Dispose()
         {
-            // C# cannot call Finalize directly; the class has no finalizer, so nothing is lost.
+            // Unadvises every sink still advised and releases the connection point.
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    if (m_aEventSinkHelpers != null)
+                    {
+                        int cnt = m_aEventSinkHelpers.Count;
+                        for (int index = 0; index < cnt; index++)
+                        {
+                            _DMbSlaveV7Events_SinkHelper helper = (_DMbSlaveV7Events_SinkHelper)m_aEventSinkHelpers[index];
+                            m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                        }
+                        m_aEventSinkHelpers = null;
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                }
+            }
             // Stops the finalizer from running again after the explicit cleanup.
             System.GC.SuppressFinalize(this);
         }
