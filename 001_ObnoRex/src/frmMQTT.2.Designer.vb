@@ -1,4 +1,0 @@
-Partial Class frmMQTT
-    Inherits System.Windows.Forms.Form
-
-End Class
