@@ -1,7 +1,7 @@
 Imports System.Diagnostics
 Imports System.Reflection
 
-' Issue 10: frmMQTT publishes the ticked readings to the broker on 127.0.0.1:1883.
+' frmMQTT publishes the ticked readings to the broker on 127.0.0.1:1883.
 Public Class MqttTests
 
     ' The MH-1 description loaded as frmCONNECT3 loads it, its readings formatted from registers

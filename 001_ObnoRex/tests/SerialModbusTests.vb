@@ -2,7 +2,7 @@ Imports System.IO
 Imports ErrCode = ObnoRex.classModBUSV2.ErrCode
 
 ''' <summary>
-''' Issues 4 and 5: the shipped device files and the serial Modbus driver (classModBUSV2) with its
+''' The shipped device files and the serial Modbus driver (classModBUSV2) with its
 ''' hand-off to the old Optidew and S4000, against the device stand-ins on socat ptys.
 ''' </summary>
 Public Class SerialModbusTests
