@@ -14,7 +14,7 @@ Public Class SetupPageTests
         MyTheme = New Theme
         MySerialMethod = SerialMethod.SERIAL
         MyDeviceInterface.MyDeviceDescription = Nothing
-        Assert.True(MyXML.ReadXML(Path.Combine(StandIn.Root, "001_ObnoRex", "src", "Devices", "hygrometer_mh1.xml"), MyDeviceInterface.MyDeviceDescription))
+        Assert.True(MyXML.ReadXML(Path.Combine(StandIn.Root, "ObnoRex", "src", "Devices", "hygrometer_mh1.xml"), MyDeviceInterface.MyDeviceDescription))
         Assert.Equal(classModBUSV2.ErrCode.OK, MyDeviceInterface.Connect(Dev.Port, 1))
     End Sub
 
