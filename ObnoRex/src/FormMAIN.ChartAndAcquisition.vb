@@ -205,7 +205,7 @@ Partial Public Class FormMAIN
         ChartSettings.updateRate = 2
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormMAIN_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Text = MyTheme.mainapp.title
         Me.Icon = MyTheme.appIcon
         picLOGO.Image = MyTheme.appLogo

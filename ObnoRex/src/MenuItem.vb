@@ -3,7 +3,7 @@
 ''' </summary>
 Public Class MenuItem
 
-    Private Sub UserControl1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub MenuItem_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 End Class

@@ -231,7 +231,7 @@ Partial Public Class SetupForm
         frmWAIT.Close()
     End Sub
 
-    Private Sub btnHELP_CONNECT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHELP_SETUP.Click
+    Private Sub btnHELP_SETUP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHELP_SETUP.Click
         EWriterHelp("550")
     End Sub
 
@@ -412,7 +412,7 @@ Partial Public Class SetupForm
     End Sub
 
 
-    Private Sub Panel2_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles panelTOOLS.Paint
+    Private Sub panelTOOLS_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles panelTOOLS.Paint
 
 
     End Sub

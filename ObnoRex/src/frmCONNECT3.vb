@@ -819,7 +819,7 @@ EarlyExit:
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnHELP_CONNECT.Click
+    Private Sub btnHELP_CONNECT_Click(sender As Object, e As EventArgs) Handles btnHELP_CONNECT.Click
         EWriterHelp("500")
 
     End Sub
@@ -923,7 +923,7 @@ EarlyExit:
 
     End Sub
 
-    Private Sub lblDOWNLOAD_Click(sender As Object, e As EventArgs) Handles lblDOWNLOAD2.Click
+    Private Sub lblDOWNLOAD2_Click(sender As Object, e As EventArgs) Handles lblDOWNLOAD2.Click
         Try
             System.Diagnostics.Process.Start("http://www.galvedor.example/uk/support/sware-downloads.php")
         Catch ex As Exception
@@ -1141,7 +1141,7 @@ EarlyExit:
         OptionsForm.Show()
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles btnABOUT.Click
+    Private Sub btnABOUT_Click(sender As Object, e As EventArgs) Handles btnABOUT.Click
         aboutForm = New frmABOUT(Me)
         aboutForm.ShowDialog(Me)
 

@@ -1526,7 +1526,7 @@ Public Class frmPROFILING
 
     End Sub
 
-    Private Sub Label8_Click(sender As Object, e As EventArgs) Handles lblWARNMSG.Click
+    Private Sub lblWARNMSG_Click(sender As Object, e As EventArgs) Handles lblWARNMSG.Click
 
     End Sub
 End Class

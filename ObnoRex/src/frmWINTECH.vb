@@ -147,11 +147,11 @@ Public Class frmWINTECH
         End Select
     End Function
 
-    Private Sub AxMbMasterV71_ConnectionDropped(sender As Object, e As AxMBMASTERV7Lib._DMbMasterV7Events_ConnectionDroppedEvent) Handles modBUSTCP.ConnectionDropped
+    Private Sub modBUSTCP_ConnectionDropped(sender As Object, e As AxMBMASTERV7Lib._DMbMasterV7Events_ConnectionDroppedEvent) Handles modBUSTCP.ConnectionDropped
         Connected = False
     End Sub
 
-    Private Sub AxMbMasterV71_ConnectionEstablished(sender As Object, e As AxMBMASTERV7Lib._DMbMasterV7Events_ConnectionEstablishedEvent) Handles modBUSTCP.ConnectionEstablished
+    Private Sub modBUSTCP_ConnectionEstablished(sender As Object, e As AxMBMASTERV7Lib._DMbMasterV7Events_ConnectionEstablishedEvent) Handles modBUSTCP.ConnectionEstablished
         RESULT = CommsResponse.OK
         Connected = True
     End Sub
