@@ -36,7 +36,7 @@ namespace MBMASTERV7Lib
 
 		public  void add_ConnectionDropped(_DMbMasterV7Events_ConnectionDroppedEventHandler h)
 		{
-			_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= null;
+			_DMbMasterV7Events_SinkHelper helper = null;
 			int pdwCookie = 0;
 			// Add and remove lock this instance, so the list and the connection point change
 			// together.
@@ -47,14 +47,14 @@ namespace MBMASTERV7Lib
 				{
 					Init();
 				}
-				_DMbMasterV7Events_SinkHelper= new _DMbMasterV7Events_SinkHelper();
+				helper = new _DMbMasterV7Events_SinkHelper();
 				pdwCookie = 0;
 				// Advise runs before the sink is listed, so a failed Advise leaves nothing to
 				// remove. Adding the same handler twice advises two sinks.
-				m_ConnectionPoint.Advise(_DMbMasterV7Events_SinkHelper, out pdwCookie);
-				_DMbMasterV7Events_SinkHelper.m_dwCookie = pdwCookie;
-				_DMbMasterV7Events_SinkHelper.m_ConnectionDroppedDelegate= h;
-				m_aEventSinkHelpers.Add(_DMbMasterV7Events_SinkHelper);
+				m_ConnectionPoint.Advise(helper, out pdwCookie);
+				helper.m_dwCookie = pdwCookie;
+				helper.m_ConnectionDroppedDelegate= h;
+				m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -70,13 +70,13 @@ namespace MBMASTERV7Lib
 					int count = m_aEventSinkHelpers.Count;
 					for (int i = 0; i < count; i++)
 					{
-						_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
+						_DMbMasterV7Events_SinkHelper helper = (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
 						// Delegate Equals compares target and method. Only the first match goes
 						// per call; a handler never added is ignored.
-						if ( _DMbMasterV7Events_SinkHelper.m_ConnectionDroppedDelegate != null && _DMbMasterV7Events_SinkHelper.m_ConnectionDroppedDelegate.Equals(h) )
+						if ( helper.m_ConnectionDroppedDelegate != null && helper.m_ConnectionDroppedDelegate.Equals(h) )
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
-							m_ConnectionPoint.Unadvise(_DMbMasterV7Events_SinkHelper.m_dwCookie);
+							m_ConnectionPoint.Unadvise(helper.m_dwCookie);
 							if ( count == 1 )
 							{
 								// No sinks remain, so the connection point is released and both
@@ -98,7 +98,7 @@ namespace MBMASTERV7Lib
 		/// </summary>
 		public  void add_ConnectionEstablished(_DMbMasterV7Events_ConnectionEstablishedEventHandler h)
 		{
-			_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= null;
+			_DMbMasterV7Events_SinkHelper helper = null;
 			int pdwCookie = 0;
 			lock (this)
 			{
@@ -106,12 +106,12 @@ namespace MBMASTERV7Lib
 				{
 					Init();
 				}
-				_DMbMasterV7Events_SinkHelper= new _DMbMasterV7Events_SinkHelper();
+				helper = new _DMbMasterV7Events_SinkHelper();
 				pdwCookie = 0;
-				m_ConnectionPoint.Advise(_DMbMasterV7Events_SinkHelper, out pdwCookie);
-				_DMbMasterV7Events_SinkHelper.m_dwCookie = pdwCookie;
-				_DMbMasterV7Events_SinkHelper.m_ConnectionEstablishedDelegate= h;
-				m_aEventSinkHelpers.Add(_DMbMasterV7Events_SinkHelper);
+				m_ConnectionPoint.Advise(helper, out pdwCookie);
+				helper.m_dwCookie = pdwCookie;
+				helper.m_ConnectionEstablishedDelegate= h;
+				m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -127,11 +127,11 @@ namespace MBMASTERV7Lib
 					int count = m_aEventSinkHelpers.Count;
 					for (int i = 0; i < count; i++)
 					{
-						_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
-						if ( _DMbMasterV7Events_SinkHelper.m_ConnectionEstablishedDelegate != null && _DMbMasterV7Events_SinkHelper.m_ConnectionEstablishedDelegate.Equals(h) )
+						_DMbMasterV7Events_SinkHelper helper = (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
+						if ( helper.m_ConnectionEstablishedDelegate != null && helper.m_ConnectionEstablishedDelegate.Equals(h) )
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
-							m_ConnectionPoint.Unadvise(_DMbMasterV7Events_SinkHelper.m_dwCookie);
+							m_ConnectionPoint.Unadvise(helper.m_dwCookie);
 							if ( count == 1 )
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -150,7 +150,7 @@ namespace MBMASTERV7Lib
 		/// </summary>
 		public  void add_SlaveWriteResponse(_DMbMasterV7Events_SlaveWriteResponseEventHandler h)
 		{
-			_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= null;
+			_DMbMasterV7Events_SinkHelper helper = null;
 			int pdwCookie = 0;
 			lock (this)
 			{
@@ -158,12 +158,12 @@ namespace MBMASTERV7Lib
 				{
 					Init();
 				}
-				_DMbMasterV7Events_SinkHelper= new _DMbMasterV7Events_SinkHelper();
+				helper = new _DMbMasterV7Events_SinkHelper();
 				pdwCookie = 0;
-				m_ConnectionPoint.Advise(_DMbMasterV7Events_SinkHelper, out pdwCookie);
-				_DMbMasterV7Events_SinkHelper.m_dwCookie = pdwCookie;
-				_DMbMasterV7Events_SinkHelper.m_SlaveWriteResponseDelegate= h;
-				m_aEventSinkHelpers.Add(_DMbMasterV7Events_SinkHelper);
+				m_ConnectionPoint.Advise(helper, out pdwCookie);
+				helper.m_dwCookie = pdwCookie;
+				helper.m_SlaveWriteResponseDelegate= h;
+				m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -179,11 +179,11 @@ namespace MBMASTERV7Lib
 					int count = m_aEventSinkHelpers.Count;
 					for (int i = 0; i < count; i++)
 					{
-						_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
-						if ( _DMbMasterV7Events_SinkHelper.m_SlaveWriteResponseDelegate != null && _DMbMasterV7Events_SinkHelper.m_SlaveWriteResponseDelegate.Equals(h) )
+						_DMbMasterV7Events_SinkHelper helper = (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
+						if ( helper.m_SlaveWriteResponseDelegate != null && helper.m_SlaveWriteResponseDelegate.Equals(h) )
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
-							m_ConnectionPoint.Unadvise(_DMbMasterV7Events_SinkHelper.m_dwCookie);
+							m_ConnectionPoint.Unadvise(helper.m_dwCookie);
 							if ( count == 1 )
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -202,7 +202,7 @@ namespace MBMASTERV7Lib
 		/// </summary>
 		public  void add_SlaveReadResponse(_DMbMasterV7Events_SlaveReadResponseEventHandler h)
 		{
-			_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= null;
+			_DMbMasterV7Events_SinkHelper helper = null;
 			int pdwCookie = 0;
 			lock (this)
 			{
@@ -210,12 +210,12 @@ namespace MBMASTERV7Lib
 				{
 					Init();
 				}
-				_DMbMasterV7Events_SinkHelper= new _DMbMasterV7Events_SinkHelper();
+				helper = new _DMbMasterV7Events_SinkHelper();
 				pdwCookie = 0;
-				m_ConnectionPoint.Advise(_DMbMasterV7Events_SinkHelper, out pdwCookie);
-				_DMbMasterV7Events_SinkHelper.m_dwCookie = pdwCookie;
-				_DMbMasterV7Events_SinkHelper.m_SlaveReadResponseDelegate= h;
-				m_aEventSinkHelpers.Add(_DMbMasterV7Events_SinkHelper);
+				m_ConnectionPoint.Advise(helper, out pdwCookie);
+				helper.m_dwCookie = pdwCookie;
+				helper.m_SlaveReadResponseDelegate= h;
+				m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -231,11 +231,11 @@ namespace MBMASTERV7Lib
 					int count = m_aEventSinkHelpers.Count;
 					for (int i = 0; i < count; i++)
 					{
-						_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
-						if ( _DMbMasterV7Events_SinkHelper.m_SlaveReadResponseDelegate != null && _DMbMasterV7Events_SinkHelper.m_SlaveReadResponseDelegate.Equals(h) )
+						_DMbMasterV7Events_SinkHelper helper = (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
+						if ( helper.m_SlaveReadResponseDelegate != null && helper.m_SlaveReadResponseDelegate.Equals(h) )
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
-							m_ConnectionPoint.Unadvise(_DMbMasterV7Events_SinkHelper.m_dwCookie);
+							m_ConnectionPoint.Unadvise(helper.m_dwCookie);
 							if ( count == 1 )
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -254,7 +254,7 @@ namespace MBMASTERV7Lib
 		/// </summary>
 		public  void add_UserMsgResponse(_DMbMasterV7Events_UserMsgResponseEventHandler h)
 		{
-			_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= null;
+			_DMbMasterV7Events_SinkHelper helper = null;
 			int pdwCookie = 0;
 			lock (this)
 			{
@@ -262,12 +262,12 @@ namespace MBMASTERV7Lib
 				{
 					Init();
 				}
-				_DMbMasterV7Events_SinkHelper= new _DMbMasterV7Events_SinkHelper();
+				helper = new _DMbMasterV7Events_SinkHelper();
 				pdwCookie = 0;
-				m_ConnectionPoint.Advise(_DMbMasterV7Events_SinkHelper, out pdwCookie);
-				_DMbMasterV7Events_SinkHelper.m_dwCookie = pdwCookie;
-				_DMbMasterV7Events_SinkHelper.m_UserMsgResponseDelegate= h;
-				m_aEventSinkHelpers.Add(_DMbMasterV7Events_SinkHelper);
+				m_ConnectionPoint.Advise(helper, out pdwCookie);
+				helper.m_dwCookie = pdwCookie;
+				helper.m_UserMsgResponseDelegate= h;
+				m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -283,11 +283,11 @@ namespace MBMASTERV7Lib
 					int count = m_aEventSinkHelpers.Count;
 					for (int i = 0; i < count; i++)
 					{
-						_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
-						if ( _DMbMasterV7Events_SinkHelper.m_UserMsgResponseDelegate != null && _DMbMasterV7Events_SinkHelper.m_UserMsgResponseDelegate.Equals(h) )
+						_DMbMasterV7Events_SinkHelper helper = (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
+						if ( helper.m_UserMsgResponseDelegate != null && helper.m_UserMsgResponseDelegate.Equals(h) )
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
-							m_ConnectionPoint.Unadvise(_DMbMasterV7Events_SinkHelper.m_dwCookie);
+							m_ConnectionPoint.Unadvise(helper.m_dwCookie);
 							if ( count == 1 )
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -324,8 +324,8 @@ namespace MBMASTERV7Lib
 						int count = m_aEventSinkHelpers.Count;
 						for (int i = 0; i < count; i++)
 						{
-							_DMbMasterV7Events_SinkHelper _DMbMasterV7Events_SinkHelper= (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
-							m_ConnectionPoint.Unadvise(_DMbMasterV7Events_SinkHelper.m_dwCookie);
+							_DMbMasterV7Events_SinkHelper helper = (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
+							m_ConnectionPoint.Unadvise(helper.m_dwCookie);
 						}
 						m_aEventSinkHelpers = null;
 					}
