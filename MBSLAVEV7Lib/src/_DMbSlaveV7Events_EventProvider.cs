@@ -24,7 +24,7 @@ namespace MBSLAVEV7Lib
             // Interface ID of the outgoing event interface that FindConnectionPoint looks up.
             System.Guid tmpGuid = new System.Guid(new byte[] { 0x74, 0xb2, 0xde, 0xc6, 0xa7, 0xb, 0xd7, 0x11, 0x8a, 0x5c, 0x0, 0x4, 0x76, 0x32, 0x3c, 0x57 });
             m_ConnectionPointContainer.FindConnectionPoint(ref tmpGuid, out tmp);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)tmp;
+            m_ConnectionPoint = tmp;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

@@ -13,7 +13,7 @@ Public Class frmABOUT
 
         lblSOFTWARENAME.Text = MYTITLE
         lblSOFTWARENUMBER.Text = MyTheme.about.softwarenumber
-        lblSOFTWAREVERSION.Text = CStr(Application.ProductVersion.ToString).Substring(0, Application.ProductVersion.ToString.Length - 2)
+        lblSOFTWAREVERSION.Text = Application.ProductVersion.Substring(0, Application.ProductVersion.Length - 2)
     End Sub
 
     Private Sub linkGALVEDOR_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles linkGALVEDOR.LinkClicked
