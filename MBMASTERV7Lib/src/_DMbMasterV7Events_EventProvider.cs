@@ -317,18 +317,14 @@ namespace MBMASTERV7Lib
 		{
 			lock (this)
 			{
+				// Init sets the list with the connection point and every release clears both.
 				if ( m_ConnectionPoint != null )
 				{
-					if ( m_aEventSinkHelpers != null )
+					foreach (_DMbMasterV7Events_SinkHelper helper in m_aEventSinkHelpers)
 					{
-						int count = m_aEventSinkHelpers.Count;
-						for (int i = 0; i < count; i++)
-						{
-							_DMbMasterV7Events_SinkHelper helper = (_DMbMasterV7Events_SinkHelper)m_aEventSinkHelpers[i];
-							m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-						}
-						m_aEventSinkHelpers = null;
+						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
 					}
+					m_aEventSinkHelpers = null;
 					Marshal.ReleaseComObject(m_ConnectionPoint);
 					m_ConnectionPoint = null;
 				}

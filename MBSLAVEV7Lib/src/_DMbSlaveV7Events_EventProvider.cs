@@ -197,18 +197,14 @@ namespace MBSLAVEV7Lib
             // Unadvises every sink still advised and releases the connection point.
             lock (this)
             {
+                // Init sets the list with the connection point and every release clears both.
                 if (m_ConnectionPoint != null)
                 {
-                    if (m_aEventSinkHelpers != null)
+                    foreach (_DMbSlaveV7Events_SinkHelper helper in m_aEventSinkHelpers)
                     {
-                        int cnt = m_aEventSinkHelpers.Count;
-                        for (int index = 0; index < cnt; index++)
-                        {
-                            _DMbSlaveV7Events_SinkHelper helper = (_DMbSlaveV7Events_SinkHelper)m_aEventSinkHelpers[index];
-                            m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-                        }
-                        m_aEventSinkHelpers = null;
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                     }
+                    m_aEventSinkHelpers = null;
                     System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
                     m_ConnectionPoint = null;
                 }
