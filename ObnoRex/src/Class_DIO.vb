@@ -45,7 +45,8 @@ Public Class classDIO
             'set the port direction
             ErrInfo = DaqBoard.DConfigPort(PortNum, Direction)
             If ErrInfo.Value <> MccDaq.ErrorInfo.ErrorCode.NoErrors Then
-                Stop
+                Result = "Board " & DaqBoard.BoardNum.ToString & " port direction could not be set."
+                Return (False)
             End If
         End If
 
@@ -106,7 +107,7 @@ Public Class classDIO
             ' USEHANDLER :Modify this constant to use your own error
             ' handling function.
             ReportError = MccDaq.ErrorReporting.PrintAll
-            HandleError = MccDaq.ErrorHandling.StopAll
+            HandleError = MccDaq.ErrorHandling.DontStop
             ' ReportError and HandleError live in ErrorDefs, so these settings stay readable
             ' outside this class.
             ULStat = MccDaq.MccService.ErrHandling(ReportError, HandleError)
