@@ -58,7 +58,7 @@ Partial Public Class FormMAIN
                             ' Colour follows the plot's position among rendered plots, not the
                             ' property index. Hiding one property shifts the colours of the later
                             ' ones.
-                            .Color = ColourArray(NumPlots - 1)
+                            .Color = ColourArray((NumPlots - 1) Mod ColourArray.Length)
                             .Visible = True
                             .PlotType = Mooseworks.Trend.PlotType.Line
                             ' The "$"-stripped description is the plot's identity. UpdateChart,
@@ -70,8 +70,8 @@ Partial Public Class FormMAIN
                             .LineWidth = 2
                             .LowAlarmValue = 0
                             .HighAlarmValue = 0
-                            .HighAlarmColor = ColourArray(NumPlots - 1)
-                            .LowAlarmColor = ColourArray(NumPlots - 1)
+                            .HighAlarmColor = ColourArray((NumPlots - 1) Mod ColourArray.Length)
+                            .LowAlarmColor = ColourArray((NumPlots - 1) Mod ColourArray.Length)
                             .LowAlarmEnable = False
                             .HighAlarmEnable = False
                         End With
@@ -95,7 +95,6 @@ Partial Public Class FormMAIN
         Dim x As UInt16
         Dim y As UInt16
         Dim ValueIndex As UInt16
-        Dim z As UInt16 = 0
         Dim DeviceProperty As UInt16
 
         Dim AvailableData As UInt16 = graphMAIN.Plots.Length
@@ -105,6 +104,7 @@ Partial Public Class FormMAIN
 
         'Rebuild number of points for all Graphed series.
         Dim elapsedtime As New System.TimeSpan(0, 0, 0, 0, Environment.TickCount - m_ticks)
+        If AvailableData = 0 Then Exit Sub
         xarray(0) = m_start.Add(elapsedtime)
 
         If xarray.Length > 0 Then
@@ -114,12 +114,10 @@ Partial Public Class FormMAIN
             Next
         End If
 
-        z = 0
-
         'For each series in the chart graph, find the current data value from the data object
         DeviceProperty = 0
-        ' yarray is filled in plot order. z moves on only when a plot finds its output value, and
-        ' only the first matching value per plot is taken.
+        ' Each plot's value goes to the plot's own slot of yarray, and only the first matching
+        ' value per plot is taken.
         For x = 0 To UBound(graphMAIN.Plots)
             For y = 0 To UBound(MyDescription.DeviceProperties)
 
@@ -133,11 +131,10 @@ Partial Public Class FormMAIN
                             ' Only the first element of the value is plotted. Non-numeric text is
                             ' plotted as 0.
                             If IsNumeric(MyDescription.FormattedOutputValues(ValueIndex).Value(0).Value) Then
-                                yarray(z) = CType(MyDescription.FormattedOutputValues(ValueIndex).Value(0).Value, Double)
+                                yarray(x) = CType(MyDescription.FormattedOutputValues(ValueIndex).Value(0).Value, Double)
                             Else
-                                yarray(z) = 0
+                                yarray(x) = 0
                             End If
-                            z = z + 1
                             Exit For
                         End If 'property number match
                     Next ValueIndex
@@ -262,15 +259,15 @@ Partial Public Class FormMAIN
 
         For i As Integer = 0 To UBound(MyDeviceInterface.MyDeviceDescription.MainPage.Tools)
             If Not MyDeviceInterface.MyDeviceDescription.MainPage.Tools(i).Name Is Nothing Then
-                menuTOOLS.Items.Add(MyDeviceInterface.MyDeviceDescription.MainPage.Tools(i).Label)
+                Dim toolItem As ToolStripItem = menuTOOLS.Items.Add(MyDeviceInterface.MyDeviceDescription.MainPage.Tools(i).Label)
                 Try
                     ' The settings icon is used only if looking up the named resource throws.
-                    menuTOOLS.Items(i).Image = My.Resources.ResourceManager.GetObject(MyDeviceInterface.MyDeviceDescription.MainPage.Tools(i).Icon)
+                    toolItem.Image = My.Resources.ResourceManager.GetObject(MyDeviceInterface.MyDeviceDescription.MainPage.Tools(i).Icon)
                 Catch ex As Exception
-                    menuTOOLS.Items(i).Image = My.Resources.settings_light
+                    toolItem.Image = My.Resources.settings_light
                 End Try
                 ' The Tag holds two fields, ValueNow and Write, joined by "|".
-                menuTOOLS.Items(i).Tag = MyDeviceInterface.MyDeviceDescription.MainPage.Tools(i).ValueNow & "|" & MyDeviceInterface.MyDeviceDescription.MainPage.Tools(i).Write
+                toolItem.Tag = MyDeviceInterface.MyDeviceDescription.MainPage.Tools(i).ValueNow & "|" & MyDeviceInterface.MyDeviceDescription.MainPage.Tools(i).Write
             End If
         Next
 
@@ -347,7 +344,8 @@ Partial Public Class FormMAIN
         Dim smilePen As Pen = New Pen(ProfessionalColors.ButtonPressedBorder)
         Try
             smilePen.Width = 4
-            ' Draws a 32x32 smile and two eyes. The pen is disposed even if drawing throws.
+            ' Draws a 32x32 smile and two eyes. The pen and graphics are disposed even if
+            ' drawing throws.
             g.DrawCurve(smilePen, New Point() {New Point(4, 14), New Point(16, 24), New Point(28, 14)})
 
             g.DrawEllipse(smilePen, New Rectangle(New Point(7, 4), New Size(3, 3)))
@@ -356,6 +354,7 @@ Partial Public Class FormMAIN
 
         Finally
             smilePen.Dispose()
+            g.Dispose()
         End Try
 
         Return image
@@ -421,6 +420,7 @@ Partial Public Class FormMAIN
     Private Sub gridLIVE_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridLIVE.CellDoubleClick
         Dim PresentPropertyName As String
 
+        If e.RowIndex < 0 Then Exit Sub
         PresentPropertyName = gridLIVE.Item(0, e.RowIndex).Value
         ' Only rows showing the double-click marker text open the expanded view. The form is
         ' reused after it is first created.
@@ -610,8 +610,9 @@ Partial Public Class FormMAIN
             HideAllSeries()
             ShowHideSeries("", False, True)
         Else
-            ' Checked is read here and flipped only at the end. The image and the ShowHideSeries
-            ' call both see the state from before this click.
+            ' Checked is flipped first. The image and the ShowHideSeries
+            ' call both see the state after this click.
+            ClickedMenuItem.Checked = Not ClickedMenuItem.Checked
             If ClickedMenuItem.Checked = True Then
                 ClickedMenuItem.Image = My.Resources.chart
             Else
@@ -620,7 +621,6 @@ Partial Public Class FormMAIN
 
             ' The series is identified by the menu text, which is the "$"-stripped description.
             ShowHideSeries(ClickedMenuItem.Text, ClickedMenuItem.Checked, False)
-            ClickedMenuItem.Checked = Not ClickedMenuItem.Checked
         End If
     End Sub
 

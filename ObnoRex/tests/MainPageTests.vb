@@ -177,6 +177,9 @@ Public Class MainPageTests
                                        Seen = expandedForm.Text & "|" & String.Join("|", From r As DataGridViewRow In expandedForm.gridVIEW.Rows Select $"{r.Cells(1).Value}:{r.Cells(3).Value}")
                                        expandedForm.Close()
                                    End Sub
+                ' A double click on the column headers (row -1, which Mono's grid doesn't raise) opens nothing
+                GetType(FormMAIN).GetMethod("gridLIVE_CellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {MainForm.gridLIVE, New DataGridViewCellEventArgs(1, -1)})
+                Assert.Null(expandedForm)
                 T.Start()
                 GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm.gridLIVE, {New DataGridViewCellEventArgs(1, Row)})
                 T.Stop()
