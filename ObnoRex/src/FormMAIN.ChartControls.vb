@@ -112,7 +112,7 @@ Partial Public Class FormMAIN
     Private Sub btnRESET_Click(sender As Object, e As EventArgs)
 
         Dim iRes As MsgBoxResult
-        iRes = MsgBox("Resetting the chart will erase all chart data." & vbCr & vbCr & "Are you sure you want to reset the chart?", CType(MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, MsgBoxStyle), MYTITLE)
+        iRes = MsgBox("Resetting the chart will erase all chart data." & vbCr & vbCr & "Are you sure you want to reset the chart?", CType(MsgBoxStyle.Critical + MsgBoxStyle.YesNo, MsgBoxStyle), MYTITLE)
         If iRes = vbYes Then
             graphMAIN.Clear()
 
@@ -161,7 +161,7 @@ Partial Public Class FormMAIN
     ''' </summary>
     Private Sub btnOPTIONS_Click(sender As Object, e As EventArgs) Handles btnOPTIONS.Click
         Dim iRes As MsgBoxResult
-        iRes = MsgBox("Launching the options page will stop any logging and" & vbCr & "clear the chart in the current data acquisition session." & vbCr & vbCr & "Are you sure you want to launch the main options page?", CType(MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, MsgBoxStyle), MYTITLE)
+        iRes = MsgBox("Launching the options page will stop any logging and" & vbCr & "clear the chart in the current data acquisition session." & vbCr & vbCr & "Are you sure you want to launch the main options page?", CType(MsgBoxStyle.Critical + MsgBoxStyle.YesNo, MsgBoxStyle), MYTITLE)
         If iRes = MsgBoxResult.No Then Exit Sub
 
         If LoggingForm.AmLogging = True Then LoggingForm.StopLogging(False)
@@ -389,6 +389,8 @@ Partial Public Class FormMAIN
 
         CentreForm(modBusEdit)
         modBusEdit.ShowDialog(Me)
+        modBusEdit.Dispose()
+        modBusEdit = Nothing
 
 
     End Sub
@@ -414,6 +416,7 @@ Partial Public Class FormMAIN
                 Dim Res As Boolean = DigIO.InitIO("")
                 If Res = False Then
                     MsgBox("The digital I/O module could not be found and/or initialised." & vbCr & "Ensure the module is installed correctly and connected to the PC.", vbExclamation, MYTITLE)
+                    DigIO = Nothing
                     Exit Sub
                 End If
             End If
@@ -489,6 +492,7 @@ Passwordretry:
                 pwform.ShowDialog(Me)
 
                 If pwform.DialogResult = DialogResult.Cancel Then
+                    pwform.Dispose()
                     Exit Sub
                 End If
                 If pwform.DialogResult = DialogResult.OK Then
@@ -496,12 +500,14 @@ Passwordretry:
                     Password = pwform.txtPW.Text
 
                     If Password = "<SERVICE_PASSWORD>" Then
+                        pwform.Dispose()
                         ShowModbusDialog()
                         Exit Sub
                     Else
 
                         If MsgBox("Incorrect password. Try again?", CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question, MsgBoxStyle), MYTITLE) = MsgBoxResult.Yes Then GoTo Passwordretry
 
+                        pwform.Dispose()
                         Exit Sub
 
                     End If
@@ -582,8 +588,8 @@ Passwordretry:
                         WritePending.WriteReg = rValue
                         WritePending.WriteValue = oValue
                         WritePending.Sender = sender
-                        WritePending.WritePending = True
                         WritePending.Absolute = True
+                        WritePending.WritePending = True
 
                         Stopwatch = New Stopwatch
                         Stopwatch.Restart()
@@ -601,7 +607,7 @@ Passwordretry:
 
                             ' A retry restarts the For loop from the first segment, so segments
                             ' already written are sent again.
-                            If MsgBox("Operation timed-out. Would you like to try again?", CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), MYTITLE) = MsgBoxResult.No Then
+                            If MsgBox("Operation timed-out. Would you like to try again?", CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), MYTITLE) = MsgBoxResult.No Then
                                 Exit While
                             End If
                             System.Threading.Thread.Sleep(200)
@@ -640,7 +646,10 @@ Passwordretry:
                     pwform.Location = btnTOOLS.PointToScreen(New Point(0, btnTOOLS.Height))
                     pwform.ShowDialog(Me)
 
-                    If pwform.DialogResult = DialogResult.Cancel Then Exit Sub
+                    If pwform.DialogResult = DialogResult.Cancel Then
+                        pwform.Dispose()
+                        Exit Sub
+                    End If
                     Dim Tx As String = ""
                     If pwform.DialogResult = DialogResult.OK Then
                         Tx = pwform.txtPW.Text
