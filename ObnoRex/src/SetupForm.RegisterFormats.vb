@@ -113,6 +113,8 @@ Partial Public Class SetupForm
                     ' word is ORed in. Example: register 243 (F3h), mask 65295 (FF0Fh) and code
                     ' word 32 (20h) give 3 Or 32 = 35 (23h).
                     ResultVal = Registers(RegNum) And Mask
+                Else
+                    ResultVal = Registers(RegNum)
                 End If
                 ResultVal = ResultVal Or CodeWord1
             ElseIf InStr(LCase(Expression), "=") Then
@@ -531,6 +533,8 @@ Partial Public Class SetupForm
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            If writer IsNot Nothing Then writer.Close()
         End Try
     End Function
 
