@@ -30,7 +30,7 @@ Partial Public Class SetupForm
             Return LoadMixedFile(file)
         End If
         Try
-            Dim myfile As New System.IO.StreamReader(file)
+            Using myfile As New System.IO.StreamReader(file)
             myline = myfile.ReadLine
             Dim ROW As UInt16
             ROW = 1
@@ -60,6 +60,7 @@ Partial Public Class SetupForm
                 myline = myfile.ReadLine
             Loop
             myfile.Close()
+            End Using
             Return True
         Catch ex As Exception
             ' Failures are logged here and reported as False. The caller shows the message box.
@@ -73,7 +74,7 @@ Partial Public Class SetupForm
         Dim allMatch As Boolean = False
         Try
 
-            Dim myfile As New System.IO.StreamReader(file)
+            Using myfile As New System.IO.StreamReader(file)
             Dim myline As String = myfile.ReadLine
             Dim ROW As UInt16
             ROW = 1
@@ -115,6 +116,7 @@ Partial Public Class SetupForm
             Loop
 
             myfile.Close()
+            End Using
             Return True
         Catch ex As Exception
             AppLog("Error loading file: " & file, False)
@@ -290,9 +292,13 @@ Partial Public Class SetupForm
                 MsgBox("Cannot interpolate dry from row " & Rows & ". Please choose a valid row", MsgBoxStyle.Exclamation, MYTITLE)
                 Exit Sub
             End If
-            ' Non-numeric text throws here. A factor of 0 makes the step infinite, and
-            ' Convert.ToUInt32 then throws.
-            Dim value As Double = CDbl(txtINTDRY.Text)
+            ' Non-numeric text and a factor of 0 are refused here, because a factor of 0
+            ' would make the step infinite.
+            Dim value As Double
+            If Not Double.TryParse(txtINTDRY.Text, value) OrElse value = 0 Then
+                MsgBox("Please enter a valid non-zero factor", MsgBoxStyle.Exclamation, MYTITLE)
+                Exit Sub
+            End If
             Dim Addr, aboveAddr As UInt32
             aboveAddr = CUInt(gridTABLE.Rows(Rows).Cells(2).Value)
             Addr = CUInt(gridTABLE.Rows(Rows + 1).Cells(2).Value)
@@ -362,9 +368,13 @@ Partial Public Class SetupForm
                 MsgBox("Cannot interpolate wet from row " & Rows & ". Please choose a valid row", MsgBoxStyle.Exclamation, MYTITLE)
                 Exit Sub
             End If
-            ' Non-numeric text throws here. A negative factor gives a negative step, which
+            ' Non-numeric text is refused here. A negative factor gives a negative step, which
             ' Convert.ToUInt32 rejects.
-            Dim value As Double = CDbl(txtINTWET.Text)
+            Dim value As Double
+            If Not Double.TryParse(txtINTWET.Text, value) Then
+                MsgBox("Please enter a valid factor", MsgBoxStyle.Exclamation, MYTITLE)
+                Exit Sub
+            End If
             Dim Addr, belowAddr As UInt32
             Addr = CUInt(gridTABLE.Rows(Rows).Cells(2).Value)
             belowAddr = CUInt(gridTABLE.Rows(Rows - 1).Cells(2).Value)
