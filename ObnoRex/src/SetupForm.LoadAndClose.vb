@@ -20,6 +20,7 @@ Partial Public Class SetupForm
     End Property
 
     Private Sub SetupForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Return
         ' Cancelling the close keeps this form instance and its table alive so it can be shown
         ' again; without it the form would be disposed.
         e.Cancel = True
