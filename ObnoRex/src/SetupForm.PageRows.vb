@@ -22,7 +22,7 @@ Partial Public Class SetupForm
             ' grid must therefore have at least Rows.Count + 1 rows.
             If String.IsNullOrEmpty(MyTable.Rows(rTo - 1)(MyTable.Columns.Count - 1)) Then gridTABLE.Rows(rTo).ReadOnly = True
             For cTo = 0 To MyTable.Columns.Count - 1
-                If InStr(MyTable.Rows(rTo - 1)(0).ToString, "#") > 0 Then
+                If MyTable.Rows(rTo - 1)(0).ToString.StartsWith("#") Then
                     MyDescript = MyTable.Rows(rTo - 1)(0).ToString
                     ' The table itself is rewritten here, not just the grid: "#" plus the
                     ' upper-cased second character plus the rest, e.g. "#general" becomes
@@ -42,9 +42,8 @@ Partial Public Class SetupForm
                     MyTextColor = gridTABLE.DefaultCellStyle.ForeColor
                     MyBackColor = Nothing
                 End If
-                ' Any value containing "#" loses its first character. This assumes the marker is
-                ' always the leading character.
-                If InStr(MyValue, "#") > 0 Then
+                ' A value that starts with "#" loses that leading marker character.
+                If MyValue.StartsWith("#") Then
                     MyValue = MyValue.Substring(1, MyValue.Length - 1)
                 End If
                 If cTo = 0 Then
@@ -87,15 +86,19 @@ Partial Public Class SetupForm
                         Parts = PropertyDefinitionString.Split(" ")
                         For p1 = 0 To UBound(Parts)
                             If InStr(LCase(Parts(p1)), "property") Then
-                                ' This number indexes MyProperties by array position. The second
-                                ' pass matches on the PropertyNumber field instead, so both agree
-                                ' only while element N has PropertyNumber N.
+                                ' This number is matched against the PropertyNumber field, as in
+                                ' the second pass.
                                 PropertyNumber = Parts(p1 + 1).Split(".").ElementAt(0)
-                                If InStr(LCase(Parts(p1 + 1)), "value") > 0 Then
-                                    SelectedString = MyProperties(PropertyNumber).Value(0).Value
-                                ElseIf InStr(LCase(Parts(p1 + 1)), "unit") > 0 Then
-                                    SelectedString = MyProperties(PropertyNumber).Unit
-                                End If
+                                For Each Prop As FormattedProperty In MyProperties
+                                    If Prop.PropertyNumber = PropertyNumber Then
+                                        If InStr(LCase(Parts(p1 + 1)), "value") > 0 Then
+                                            SelectedString = Prop.Value(0).Value
+                                        ElseIf InStr(LCase(Parts(p1 + 1)), "unit") > 0 Then
+                                            SelectedString = Prop.Unit
+                                        End If
+                                        Exit For
+                                    End If
+                                Next
                                 Part = Parts(p1) & " " & Parts(p1 + 1)
                                 ' Only the first "property" token in the label is replaced,
                                 ' because of the Exit For below. Example: the Tag "Range property
@@ -154,17 +157,9 @@ Partial Public Class SetupForm
                     Next
                 Else
                     If MyLabel.Tag.ToString.Length > 0 Then
-                        For p1 = 0 To UBound(MyProperties)
-                            If MyProperties(p1).PropertyNumber = PropertyNum Then
-                                MyLabel.Text = MyLabel.Tag.ToString
-                            End If
-                        Next
+                        MyLabel.Text = MyLabel.Tag.ToString
                     ElseIf MyLabel.Tag.ToString.Length = 0 Then
-                        For p1 = 0 To UBound(MyProperties)
-                            If MyProperties(p1).PropertyNumber = PropertyNum Then
-                                MyLabel.Text = "n/a"
-                            End If
-                        Next
+                        MyLabel.Text = "n/a"
                     End If
                 End If
                 If CopyToAdjust Then
@@ -180,7 +175,7 @@ Partial Public Class SetupForm
                     ElseIf TypeOf MyAdjust Is TextBox Then
                         MyAdjust.Text = MyLabel.Text
                         Dim TheseProperties() As String = Split(MyAdjust.Tag, "|")
-                        If Not ReadOnlyPage Then
+                        If Not ReadOnlyPage AndAlso TheseProperties.Length > 3 Then
                             ShowMinMaxVal(rTo, TheseProperties(3), TheseProperties(2), Errors)
                         End If
                     End If
