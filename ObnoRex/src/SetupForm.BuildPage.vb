@@ -240,7 +240,7 @@ Partial Public Class SetupForm
                     btnSAVE.Visible = False
                     btnLOAD.Visible = False
                     For index As Integer = 0 To MyDeviceInterface.MyDeviceDescription.SetupPages(PageIndex).Category(Misc).Input.Count - 1
-                        If MyDeviceInterface.MyDeviceDescription.SetupPages(PageIndex).Category(Misc).Input(index).Interpolate IsNot Nothing Then
+                        If MyDeviceInterface.MyDeviceDescription.SetupPages(PageIndex).Category(Misc).Input(index).Interpolate IsNot Nothing AndAlso MyDeviceInterface.MyDeviceDescription.SetupPages(PageIndex).Category(Misc).Input(index).Interpolate.Length > 0 Then
                             Dim Interpolate As String = MyDeviceInterface.MyDeviceDescription.SetupPages(PageIndex).Category(Misc).Input(index).Interpolate
                             Dim SplitString() As String = Split(Interpolate, "|")
                             Dim Drysetting As Single = CSng(Split(SplitString.ElementAt(1), " ").ElementAt(1))
