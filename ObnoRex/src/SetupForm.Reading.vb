@@ -31,7 +31,7 @@ Partial Public Class SetupForm
             CurText = MyDeviceInterface.MyDeviceDescription.SetupPages(PageIndex).TableValuesNow.Columns(i).ColumnName.ToString
             ' is this col header a lookup value?
             If InStr(CurText, "($") Then
-                ' The header is split on single spaces and tokens are joined without separators,
+                ' The header is split on single spaces and plain tokens are rejoined with single spaces,
                 ' so "Flow ($A)" becomes "Flow" & " (value)" = "Flow (value)".
                 ColTexts = CurText.Split(" "c)
                 NewText = ""
@@ -42,7 +42,7 @@ Partial Public Class SetupForm
                         Lookup = MyDeviceInterface.GetInnerDependent(PickStringBetween("(", ")", ColTexts(j)), Regs, MyDeviceInterface.MyDeviceDescription.LookupValues)
                         NewText &= " (" & Lookup & ")"
                     Else
-                        NewText &= ColTexts(j)
+                        NewText &= If(NewText = "", "", " ") & ColTexts(j)
                     End If
                 Next
                 FoundOne = True
@@ -103,6 +103,7 @@ Partial Public Class SetupForm
             Reading = False
 
         Catch ex As Exception
+            Errors = True
             UASInterface.READINGSETUPPAGE = False
             Reading = False
 
