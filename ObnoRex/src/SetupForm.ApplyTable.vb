@@ -64,10 +64,10 @@ Partial Public Class SetupForm
                 ' then skips the step, order and range checks for that row, so only the
                 ' non-numeric message is recorded.
                 Try
-                    ' Each row is compared with the next grid row, even when that row lies past
-                    ' endRow. With rows=1-5, row 5 is compared with row 6 if it exists. Faults are
+                    ' Each row is compared with the next grid row within the range, when that row
+                    ' is numeric. With rows=1-5, row 5 is not compared with row 6. Faults are
                     ' marked on the upper cell of the pair.
-                    If row < gridTABLE.RowCount - 1 Then
+                    If row < endRow AndAlso row < gridTABLE.RowCount - 1 AndAlso IsNumeric(gridTABLE(c, row + 1).Value) Then
                         Dim cr0, cr1 As Double
                         cr0 = gridTABLE(c, row).Value
                         cr1 = gridTABLE(c, row + 1).Value

@@ -90,6 +90,11 @@ Public Class SetupPageTests
         Assert.Equal({"60..60 = 7"}, WriteAll(f, {"Reg(60).RWALL"}, {"7"}))
         Dim w = WriteAll(f, {"Reg(100).RWALL", "Reg(160).RWALL"}, {"1", "2"})
         Assert.Equal({"100..159", "160..160 = 2"}, {w(0).Split(" "c)(0), w(1)})
+
+        ' A table rule compares only the rows it names: row 3 lies outside rows 1-2 and may be lower
+        f.DrawTable(New UASInterface.Input With {.TableColumnHeaders = {"", "v"}, .TableRowHeaders = {"a", "b", "c"}, .TableColumnCells = {New String() {"Reg(60).A1", "Reg(61).A1", "Reg(62).A1"}}}, False)
+        For r = 1 To 3 : f.gridTABLE(1, r).Value = CStr({1, 2, 0}(r - 1)) : Next
+        Assert.True(Invoke(f, "checkTable", "col1(rows=1-2,max=10,min=0,ascending,dif=5,mindif=0)", New List(Of String)))
     End Sub
 
     Private Function WriteAll(f As SetupForm, Cells() As String, Values() As String) As String()
