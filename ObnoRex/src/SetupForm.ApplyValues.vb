@@ -246,6 +246,7 @@ Partial Public Class SetupForm
                                         If anyNoncopyparams({"batch", "serial", "calibration"}, worden) Then
 
                                             Status(worden & " will not be applied", Color.Purple)
+                                            ErrCode = classModBUSV2.ErrCode.INVALID_WRITE_VALUE
                                             ' Each skip message stays on screen for at least 800
                                             ' ms before the next row can overwrite it.
                                             System.Threading.Thread.Sleep(800)
@@ -402,7 +403,7 @@ Partial Public Class SetupForm
 
             If PageType = UASInterface.SetupPageType.Normal Or PageType = UASInterface.SetupPageType.Mixed Then
 
-                Dim cap As String = ToolPanel.GetControlFromPosition(0, row).Text
+                Dim cap As String = If(ToolPanel.GetControlFromPosition(0, row) Is Nothing, "", ToolPanel.GetControlFromPosition(0, row).Text)
                 Status("")
                 MsgBox("An error occured when attempting to write" & vbCr & "'" & WriteValue & "' to '" & cap & "'" & vbCr & vbCr & "Please check the validity of value " & WriteValue, vbCritical + vbOKOnly, MYTITLE)
 
