@@ -598,8 +598,8 @@ Public Class classAppSettingsFile
                 If AllNodes(i)("id").InnerText.ToLower = Device.ToLower Then
                     'if so, update the device's settings and save
                     AllNodes(i)("chart")("xspanmins").InnerText = XspanMins.ToString
-                    AllNodes(i)("chart")("ymax").InnerText = Ymax.ToString
-                    AllNodes(i)("chart")("ymin").InnerText = Ymin.ToString
+                    AllNodes(i)("chart")("ymax").InnerText = XmlConvert.ToString(Ymax)
+                    AllNodes(i)("chart")("ymin").InnerText = XmlConvert.ToString(Ymin)
                     ' {"Td", "ppm"} is stored as "Td|ppm"; an empty list is stored as "", not
                     ' "%default%".
                     AllNodes(i)("chart")("paramsvisible").InnerText = String.Join("|", ParamsVisible)
@@ -619,9 +619,9 @@ Public Class classAppSettingsFile
             XspanMinsTag = Doc.CreateElement("xspanmins")
             XspanMinsTag.InnerText = XspanMins
             YmaxTag = Doc.CreateElement("ymax")
-            YmaxTag.InnerText = Ymax.ToString
+            YmaxTag.InnerText = XmlConvert.ToString(Ymax)
             YminTag = Doc.CreateElement("ymin")
-            YminTag.InnerText = Ymin.ToString
+            YminTag.InnerText = XmlConvert.ToString(Ymin)
             ParamsVisibleTag = Doc.CreateElement("paramsvisible")
 
             If ParamsVisible IsNot Nothing Then
