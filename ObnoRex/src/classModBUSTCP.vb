@@ -85,14 +85,16 @@ Public Class classModBUSTCP
             mvarStat = modBUSTCP.PollModbus(MyHandle, mSlave, Cmd, mAddress, mLength)
             If mvarStat = 0 Then
                 mvarStat = 1
+                RESULT = CommsResponse.BUSY
                 Exit For
             Else
                 mvarStat = 3 ' An Error occured
             End If
         Next
-        ' On success this returns the current RESULT rather than BUSY, so the caller gets whatever
-        ' state the last response left.
+        ' On success RESULT is set to BUSY; an inline call waits for the response before returning
+        ' RESULT.
         If mvarStat = 1 Then
+            If InLine Then WaitForResponse()
             Return RESULT
         ElseIf mvarStat = 3 Then
             Return CommsResponse.ERR
@@ -161,8 +163,12 @@ Public Class classModBUSTCP
         End If
     End Function
     Public Function ReadRegisters() As CommsResponse
-        ' Repeats the request stored by the previous call, including its Cmd and Address, so after
-        ' a write this sends that write's command again.
+        ' Repeats the request stored by the previous call as a holding register read; after a
+        ' write the read command and unshifted address are used.
+        If Cmd <> 3 Then
+            Cmd = 3
+            Address = Address - 1
+        End If
         Dim mvarStat As Short = modBUSTCP.PollModbus(MyHandle, Slave, Cmd, Address, Length)
         If mvarStat = 0 Then
             Return CommsResponse.BUSY
@@ -193,8 +199,8 @@ Public Class classModBUSTCP
         Cmd = 6
         Address = mAddress + 1
         Length = 1
-        ' The write is sent again on every pass, and OK comes back only if RESULT is already OK
-        ' after a send returns 0; after five passes the result is ERR.
+        ' The write is sent again only while the send fails; once a send returns 0 an inline call
+        ' waits for the response and RESULT is returned. After five failed passes the result is ERR.
         For index As Integer = 1 To 5
             For i As Integer = 0 To Length - 1
                 Dim bytes As Integer = modBUSTCP.FillWriteBuffer(MyHandle, i, Value)
@@ -202,9 +208,9 @@ Public Class classModBUSTCP
             Dim mvarStat As Short = modBUSTCP.WriteModbus(MyHandle, Slave, Cmd, Address, Length)
             If mvarStat = 0 Then
                 mvarStat = 1
-                If RESULT = CommsResponse.OK Then
-                    Return CommsResponse.OK
-                End If
+                RESULT = CommsResponse.BUSY
+                If InLine Then WaitForResponse()
+                Return RESULT
             Else
                 mvarStat = 3
             End If
