@@ -156,7 +156,7 @@ Public Class classOPTIDEW
                         MYTITLE)
 
         Else
-            Dim sr As New System.IO.StreamReader(tablefile)
+            Using sr As New System.IO.StreamReader(tablefile)
             line = sr.ReadLine
 
             ' Columns are added without checking, so this expects tables that have no columns yet.
@@ -186,6 +186,7 @@ Public Class classOPTIDEW
 
             Catch ex As Exception
             End Try
+            End Using
 
         End If
 
@@ -539,6 +540,13 @@ Public Class classOPTIDEW
         Dim SWVP_Above_Ice As Double
         Dim RH As Single
 
+        ' Fahrenheit readings are converted to °C first, because the vapour pressure formulas work
+        ' in °C.
+        If InStr(MyOptidew.Units, "F") > 0 Then
+            dp = (dp - 32) / 1.8
+            t = (t - 32) / 1.8
+        End If
+
         ' The dew point pressure uses the water curve above 0 and the ice curve at or below 0.
         If dp > 0 Then
             SWVP_Above_Ice = GetSwvpWater(dp)
@@ -691,6 +699,18 @@ Public Class classOPTIDEW
             If TmpTmp < 0 Then TmpTmp += 8000
             modBUSRegisters(2) = Convert.ToUInt16(TmpTmp)
 
+            'Units
+            UnitsValue = CUShort(Mid(Str, 33, 1))
+            If UnitsValue = 1 Then
+                MyOptidew.Units = "°F"
+            ElseIf UnitsValue = 0 Then
+                MyOptidew.Units = "°C"
+            Else
+                MyOptidew.Units = "°?"
+            End If
+
+            modBUSRegisters(8) = UnitsValue
+
             'RH
 
             modBUSRegisters(3) = CUShort(Mid(Str, 10, 4))
@@ -757,19 +777,6 @@ Public Class classOPTIDEW
                     MyOptidew.Status = "UNKNOWN"
             End Select
             modBUSRegisters(7) = StatusValue
-
-
-            'Units
-            UnitsValue = CUShort(Mid(Str, 33, 1))
-            If UnitsValue = 1 Then
-                MyOptidew.Units = "°F"
-            ElseIf UnitsValue = 0 Then
-                MyOptidew.Units = "°C"
-            Else
-                MyOptidew.Units = "°?"
-            End If
-
-            modBUSRegisters(8) = UnitsValue
 
 
 
