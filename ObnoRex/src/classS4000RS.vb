@@ -117,8 +117,8 @@ Public Class classS4000RS
         SerialOut(Msga, SerialPort)
         'wait to 2 seconds for the resonse
         For tries As Integer = 0 To 3
-            ' The command goes out once; each of the four tries only waits again, so a silent
-            ' line costs about 4 × (2000 + 500) ms.
+            ' The command is sent again before each retry, so a silent line costs about
+            ' 4 × (2000 + 500) ms.
             SerialBuffer = ""
             ResponseDone = False
             BytesToRead = 0
@@ -139,11 +139,12 @@ Public Class classS4000RS
             sTimer.Stop()
 
             If ResponseDone Then Exit For
-            'No luck, so let's flush the buffer before retrying
-            SerialPort.DiscardInBuffer()
-            ' Bytes arriving during this pause stay in the buffer and count toward the next
-            ' try.
+            'No luck, so let's pause, flush the buffer and resend before retrying
             System.Threading.Thread.Sleep(500)
+            If tries < 3 Then
+                SerialPort.DiscardInBuffer()
+                SerialOut(Msga, SerialPort)
+            End If
         Next
 
         sTimer = Nothing
@@ -184,7 +185,7 @@ Public Class classS4000RS
         If StartAddr = 0 And EndAddr = 19 Then
             'let's do a simple updated cycle
             Dim RetVal As ErrCode
-            RetVal = SendCmdAndWait(SerialPort, ReadingCount, 2000)
+            RetVal = SendCmdAndWait(SerialPort, ReadingCount, WaitDelay)
             ' Advances even after a failure, so one silent command cannot stall the cycle; a
             ' full refresh of ten values takes ten calls. With the single VDS command the
             ' counter stays at 0.
@@ -199,7 +200,7 @@ Public Class classS4000RS
             'Let's do a generic (mimic S4000 but in ASCII) query
             Dim RetVal As ErrCode
             ' Fills registers 0 and 1 but leaves Regs untouched.
-            RetVal = SendCmdAndWait(SerialPort, CmdIndx.dpc, 2000) ' default for S4000
+            RetVal = SendCmdAndWait(SerialPort, CmdIndx.dpc, WaitDelay)
             Return RetVal
         End If
 
