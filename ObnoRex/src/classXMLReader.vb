@@ -815,13 +815,13 @@ Public Class classXMLReader
                     .ValueOrLookup = GetInnerNode("Value", subList)
                     .Unit = GetInnerNode("Unit", subList)
                     Dim St$ = GetInnerNode("Log", subList)
-                    If St.Length = 0 Then
+                    If String.IsNullOrEmpty(St) Then
                         Propertie(i).Log = False
                     Else
                         Propertie(i).Log = St
                     End If
                     St = GetInnerNode("Chart", subList)
-                    If St.Length = 0 Then
+                    If String.IsNullOrEmpty(St) Then
                         Propertie(i).Chart = False
                     Else
                         Propertie(i).Chart = St

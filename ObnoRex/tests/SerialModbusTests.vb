@@ -182,6 +182,14 @@ Public Class SerialModbusTests
         Dim text = String.Concat(lines.Where(Function(l) Not l.ToLower.Contains("signature")).Select(Function(l) l & vbCrLf))
         Dim signed = lines.First(Function(l) l.Contains("<signature>"))
         Assert.Equal(PickStringBetween("<signature>", "</signature>", signed), getSHA1Hash(text))
+
+        ' A property without Log or Chart is neither logged nor charted, and the file still loads
+        Dim Bare = IO.Path.GetTempFileName
+        IO.File.WriteAllLines(Bare, lines.Where(Function(l) Not l.Contains("signature") AndAlso Not l.Contains("<Log>") AndAlso Not l.Contains("<Chart>")))
+        Dim Desc As New UASInterface.DeviceDescription
+        Assert.True(MyXML.ReadXML(Bare, Desc))
+        Assert.False(Desc.DeviceProperties(0).Log Or Desc.DeviceProperties(0).Chart)
+        IO.File.Delete(Bare)
     End Sub
 
 End Class
