@@ -75,7 +75,7 @@ Public Class frmABOUT
         ' keeps the designer default, which is visible.
         If WhoStartedMe Is frmCONNECT3 Then
             btnHELP_ABOUT.Visible = False
-        ElseIf LCase(CType(WhoStartedMe, Form).Name) = "formmain" Then
+        ElseIf WhoStartedMe IsNot Nothing AndAlso LCase(CType(WhoStartedMe, Form).Name) = "formmain" Then
             btnHELP_ABOUT.Visible = True
         End If
     End Sub
