@@ -229,7 +229,7 @@ Public Class frmMANUAL
                                   "IMPORTANT:" & vbCr & vbCr &
                                   "Refer to user manual or contact technical support regarding" & vbCr &
                                   "recommended VDS temperature settings.",
-                                  vbQuestion + vbYesNo + vbCritical, MyTheme.about.softwarename) = vbNo Then Exit Sub
+                                  vbQuestion + vbYesNo, MyTheme.about.softwarename) = vbNo Then Exit Sub
 
                         Me.Cursor = Cursors.WaitCursor
                         Me.Refresh()
