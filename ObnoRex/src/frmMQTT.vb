@@ -108,10 +108,12 @@ Public Class frmMQTT
 
     Private Sub frmMQTT_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
-        ' Closing is cancelled and the form is hidden instead, so the client, timer and ticked
+        ' A user close is cancelled and the form is hidden instead, so the client, timer and ticked
         ' items keep their state while the form is not shown.
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 
 
@@ -121,6 +123,8 @@ Public Class frmMQTT
         ToolTip1.ToolTipTitle = MyTheme.mainapp.title
 
         Setstatelabel(False)
+
+        MyTimer.SynchronizingObject = Me
 
         txtCLIENTID.Text = My.Computer.Name & "_CLIENT"
 
@@ -212,7 +216,7 @@ Public Class frmMQTT
 
     End Function
 
-    Private Sub MyTimer_Elapsed(sender As Object, e As ElapsedEventArgs) Handles MyTimer.Elapsed
+    Private Async Sub MyTimer_Elapsed(sender As Object, e As ElapsedEventArgs) Handles MyTimer.Elapsed
 
         Dim format As String = ""
 
@@ -252,11 +256,11 @@ Public Class frmMQTT
                 If format = "text" Then
                     ' This trims the newline added after the last item.
                     If textData.EndsWith(vbNewLine) Then textData = textData.Substring(0, textData.Length - vbNewLine.Length)
-                    MqttClient.PublishAsync(txtTOPIC.Text, textData)
+                    Await MqttClient.PublishAsync(txtTOPIC.Text, textData)
                 ElseIf format = "json" Then
                     If jsonData.EndsWith(",") Then jsonData = jsonData.Substring(0, jsonData.Length - 1)
                     jsonData &= "]}}"
-                    MqttClient.PublishAsync(txtTOPIC.Text, jsonData)
+                    Await MqttClient.PublishAsync(txtTOPIC.Text, jsonData)
                 End If
 
 
