@@ -228,6 +228,7 @@ Public Class frmWINTECH
             If ret = classModBUSV2.ErrCode.OK Then Exit For
             Thread.Sleep(RetryDelay)
         Next
+        Err = ErrMsg
         Return ret
     End Function
 
@@ -341,6 +342,7 @@ Public Class frmWINTECH
             If RESULT = CommsResponse.OK Then
                 Return classModBUSV2.ErrCode.OK
             Else
+                Disconnect()
                 Return classModBUSV2.ErrCode.NOT_CONNECTED
             End If
         Else
