@@ -268,6 +268,7 @@ Public Class frmmodBUSSLAVE
                         BackGroundSlave.ReportProgress(0)
                     End If
                     If WritePending.Pending Then
+                        WritePending.Pending = False
                         If WritePending.Address = 3000 Then
                             BackGroundSlave.ReportProgress(30)
                         ElseIf WritePending.Address = 3001 Then
@@ -281,7 +282,6 @@ Public Class frmmodBUSSLAVE
                                 BackGroundSlave.ReportProgress(3)
                             End If
                         End If
-                        WritePending.Pending = False
                     End If
                     Thread.Sleep(CInt(MyDeviceInterface.MyDeviceDescription.InterPacketDelaymS))
                 Next b
@@ -315,6 +315,7 @@ Public Class frmmodBUSSLAVE
                     BackGroundSlave.ReportProgress(0)
                 End If
                 If WritePending.Pending Then
+                    WritePending.Pending = False
                     If WritePending.Address = 3000 Then
                         BackGroundSlave.ReportProgress(30)
                     ElseIf WritePending.Address = 3001 Then
@@ -328,7 +329,6 @@ Public Class frmmodBUSSLAVE
                             BackGroundSlave.ReportProgress(3)
                         End If
                     End If
-                    WritePending.Pending = False
                 End If
                 Thread.Sleep(CInt(MyDeviceInterface.MyDeviceDescription.InterPacketDelaymS))
             End If
@@ -458,7 +458,12 @@ Public Class frmmodBUSSLAVE
 
     Private Sub btnCONNECTSLAVE_Click(sender As Object, e As EventArgs) Handles btnCONNECTSLAVE.Click
         Dim ret As Boolean
-        ret = ConnectSlave(CInt(comboBAUD.SelectedItem), comboPARITY.SelectedIndex, CInt(comboDATABITS.SelectedItem), comboSTOPBITS.SelectedIndex, CInt(txtSLAVENODE.Text), 1, CInt(txtPORTSLAVE.Text))
+        Try
+            ret = ConnectSlave(CInt(comboBAUD.SelectedItem), comboPARITY.SelectedIndex, CInt(comboDATABITS.SelectedItem), comboSTOPBITS.SelectedIndex, CInt(txtSLAVENODE.Text), 1, CInt(txtPORTSLAVE.Text))
+        Catch ex As Exception
+            MsgBox("Invalid node or port", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MYTITLE)
+            ret = False
+        End Try
         EnableControls(ret)
     End Sub
 
@@ -474,8 +479,8 @@ Public Class frmmodBUSSLAVE
         Else
             Reg = CInt(txtREG3000.Text)
             Len = CInt(txtREG3001.Text)
-            If Len = 0 Then
-                ErrMsg = "Cannot have a length of zero"
+            If Len <= 0 Then
+                ErrMsg = "Length must be greater than zero"
             ElseIf Len > 125 Then
                 ErrMsg = "Cannot have a length greater than 125"
             End If
