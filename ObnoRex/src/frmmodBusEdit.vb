@@ -106,8 +106,8 @@ Public Class frmmodBusEdit
             AddressError = True
         Else
             Try
-                ' Nothing in this form calls Buttons(True), so the buttons stay off until the
-                ' caller re-enables them.
+                ' Only a failed write calls Buttons(True) here; otherwise the buttons stay off
+                ' until the caller re-enables them.
                 Call Buttons(False)
                 Call Status("Writing...")
                 If radbtn16Bit.Checked Then
@@ -180,6 +180,7 @@ Public Class frmmodBusEdit
 
             Catch ex As Exception
                 AddressError = True
+                Call Buttons(True)
             End Try
         End If
 
