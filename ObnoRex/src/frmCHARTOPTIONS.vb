@@ -438,7 +438,7 @@ Public Class frmCHARTOPTIONS
     End Sub
 
     Private Sub btnRESETCHART_Click(sender As Object, e As EventArgs) Handles btnRESETCHART.Click
-        Dim response = MsgBox("Resetting the chart will erase all chart data." & vbCr & vbCr & "Are you sure you want to reset the chart?", vbYesNo + vbCritical + vbQuestion, MYTITLE)
+        Dim response = MsgBox("Resetting the chart will erase all chart data." & vbCr & vbCr & "Are you sure you want to reset the chart?", vbYesNo + vbCritical, MYTITLE)
         ' Only an explicit Yes clears the data.
         If response = MsgBoxResult.Yes Then
             MainForm.graphMAIN.Clear()
