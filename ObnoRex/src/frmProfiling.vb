@@ -645,6 +645,8 @@ Public Class frmPROFILING
             Me.lblFILE.Text = "Error. File ...\" & Path.GetFileName(Me.LoadFile.FileName) & " could not be opened"
             MsgBox("An error occured when attempting to load the file.", vbCritical, MYTITLE)
             Exit Sub
+        Finally
+            If FileStream IsNot Nothing Then FileStream.Close()
         End Try
 
     End Sub
