@@ -76,7 +76,7 @@ Public Class classModBUSTCP
     End Function
     Public Function ReadRegisters(mSlave As Integer, mAddress As Long, mLength As Integer, InLine As Boolean, Optional WaitTime As Integer = 1500) As CommsResponse
         Slave = mSlave
-        Cmd = 3
+        Cmd = CMDType.READ_HOLDING_REGS
         Address = mAddress
         Length = mLength
         Dim mvarStat As Short
@@ -106,7 +106,7 @@ Public Class classModBUSTCP
 
     Public Function ReadRegistersSync(mSlave As Integer, mAddress As Long, mLength As Integer, ByRef Regs As Integer()) As classModBUSV2.ErrCode
         Slave = mSlave
-        Cmd = 3
+        Cmd = CMDType.READ_HOLDING_REGS
         Address = mAddress
         Length = mLength
         Dim mvarStat As Short = modBUSTCP.PollModbus(MyHandle, mSlave, Cmd, mAddress, mLength)
@@ -152,7 +152,7 @@ Public Class classModBUSTCP
     ''' </summary>
     Public Function ReadRegisters(mSlave As Integer, mAddress As Long, mLength As Integer) As CommsResponse
         Slave = mSlave
-        Cmd = 3
+        Cmd = CMDType.READ_HOLDING_REGS
         Address = mAddress
         Length = mLength
         Dim mvarStat As Short = modBUSTCP.PollModbus(MyHandle, mSlave, Cmd, mAddress, mLength)
@@ -165,8 +165,8 @@ Public Class classModBUSTCP
     Public Function ReadRegisters() As CommsResponse
         ' Repeats the request stored by the previous call as a holding register read; after a
         ' write the read command and unshifted address are used.
-        If Cmd <> 3 Then
-            Cmd = 3
+        If Cmd <> CMDType.READ_HOLDING_REGS Then
+            Cmd = CMDType.READ_HOLDING_REGS
             Address = Address - 1
         End If
         Dim mvarStat As Short = modBUSTCP.PollModbus(MyHandle, Slave, Cmd, Address, Length)
@@ -178,7 +178,7 @@ Public Class classModBUSTCP
     End Function
     Public Function WriteMultipleRegisters(mSlave As Integer, mAddress As Long, mLength As Integer, Values As Integer()) As CommsResponse
         Slave = mSlave
-        Cmd = 16
+        Cmd = CMDType.WRITE_MULTIPLE_REGS
         ' Writes send the address one higher than given (100 goes out as 101), while reads pass it
         ' unchanged.
         Address = mAddress + 1
@@ -196,7 +196,7 @@ Public Class classModBUSTCP
     End Function
     Public Function WriteSingleRegister(mSlave As Integer, mAddress As Long, Value As Integer, InLine As Boolean) As CommsResponse
         Slave = mSlave
-        Cmd = 6
+        Cmd = CMDType.WRITE_SINGLE_HOLDING_REG
         Address = mAddress + 1
         Length = 1
         ' The write is sent again only while the send fails; once a send returns 0 an inline call
@@ -219,7 +219,7 @@ Public Class classModBUSTCP
     End Function
     Public Function WriteSingleRegister(mSlave As Integer, mAddress As Long, Value As Integer) As CommsResponse
         Slave = mSlave
-        Cmd = 6
+        Cmd = CMDType.WRITE_SINGLE_HOLDING_REG
         Address = mAddress + 1
         Length = 1
         For i As Integer = 0 To Length - 1

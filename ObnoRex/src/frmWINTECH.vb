@@ -174,7 +174,7 @@ Public Class frmWINTECH
         ' The response handlers read Slave, Cmd, Address and Length from these fields. Only one
         ' request may be outstanding at a time.
         Slave = mSlave
-        Cmd = 3
+        Cmd = CMDType.READ_HOLDING_REGS
         Address = mAddress
         Length = mLength
         Dim mbStatus As Short = modBUSTCP.PollModbus(MyHandle, mSlave, Cmd, mAddress, mLength) 'poll the modbus event and read the registers from address mAddress for mLength registers
@@ -236,7 +236,7 @@ Public Class frmWINTECH
         Err = ""
         mStartAddress = mStartAddress + 1
         Slave = mSlave
-        Cmd = 16
+        Cmd = CMDType.WRITE_MULTIPLE_REGS
         Address = mStartAddress
         Length = mLength
         Dim j As Integer
@@ -268,7 +268,7 @@ Public Class frmWINTECH
         Err = ""
         mAddress = mAddress + 1
         Slave = mSlave
-        Cmd = 6
+        Cmd = CMDType.WRITE_SINGLE_HOLDING_REG
         Address = mAddress
         Length = 1
         ' Single-register write (function 6). Only buffer slot 0 is used.
