@@ -472,7 +472,7 @@ Partial Public Class FormMAIN
                 End With
                 Exit Sub
             Else
-                MsgBox("Couldn't stop background communications. Aborting operation.", CType(MsgBoxStyle.Exclamation, MsgBoxStyle), MYTITLE)
+                MsgBox("Couldn't stop background communications. Aborting operation.", MsgBoxStyle.Exclamation, MYTITLE)
                 Exit Sub
             End If
         ElseIf LCase(e.ClickedItem.ToString) = "modbus utility" Then
@@ -672,7 +672,7 @@ Passwordretry:
                         End If
                     End If
                     If InvalidEntry Then
-                        MsgBox("Invalid or no value entered." & vbCr & "Write will be ignored.", CType(MsgBoxStyle.Exclamation, MsgBoxStyle), MYTITLE)
+                        MsgBox("Invalid or no value entered." & vbCr & "Write will be ignored.", MsgBoxStyle.Exclamation, MYTITLE)
                         Exit Sub
                     End If
 

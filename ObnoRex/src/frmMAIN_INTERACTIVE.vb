@@ -51,7 +51,7 @@ Public Class frmMAIN_INTERACTIVE
         gridITEMS.EndEdit()
         Dim Value As UInt16
         If gridITEMS.CurrentRow Is Nothing OrElse Not UInt16.TryParse(CStr(gridITEMS.CurrentRow.Cells(2).Value), Value) Then
-            MsgBox("Invalid or no value entered." & vbCr & "Write will be ignored.", CType(MsgBoxStyle.Exclamation, MsgBoxStyle), MYTITLE)
+            MsgBox("Invalid or no value entered." & vbCr & "Write will be ignored.", MsgBoxStyle.Exclamation, MYTITLE)
             Exit Sub
         End If
         Status("Writing...")
