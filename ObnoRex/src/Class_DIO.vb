@@ -18,7 +18,6 @@ Public Class classDIO
     Public Function InitIO(Optional ByRef Result As String = "") As Boolean
         Dim ErrInfo As MccDaq.ErrorInfo
         Dim FirstPortNum As Integer
-        Dim PortString As String
         Dim UL_Initialised As Boolean
 
         UL_Initialised = InitUL()
@@ -50,7 +49,6 @@ Public Class classDIO
             End If
         End If
 
-        PortString = PortNum.ToString
         Result = "Digital I/O for VDS control initialised OK"
         Return (True)
 
