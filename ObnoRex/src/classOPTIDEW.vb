@@ -534,18 +534,22 @@ Public Class classOPTIDEW
 
     End Function
 
+    ''' <summary>
+    ''' A reading in °F is converted to °C, because the vapour pressure formulas work in °C.
+    ''' </summary>
+    Private Function InCelsius(value As Single) As Single
+        If InStr(MyOptidew.Units, "F") > 0 Then Return (value - 32) / 1.8
+        Return value
+    End Function
+
     Private Function CorrectRH(dp As Single, t As Single) As String
 
         Dim SWVP_Above_Water As Double
         Dim SWVP_Above_Ice As Double
         Dim RH As Single
 
-        ' Fahrenheit readings are converted to °C first, because the vapour pressure formulas work
-        ' in °C.
-        If InStr(MyOptidew.Units, "F") > 0 Then
-            dp = (dp - 32) / 1.8
-            t = (t - 32) / 1.8
-        End If
+        dp = InCelsius(dp)
+        t = InCelsius(t)
 
         ' The dew point pressure uses the water curve above 0 and the ice curve at or below 0.
         If dp > 0 Then
@@ -575,12 +579,8 @@ Public Class classOPTIDEW
     End Function
 
     Public Function correctgm3(dewpoint As Single, temp As Single) As Single
-        ' Fahrenheit readings are converted to °C first, because the vapour pressure formula works
-        ' in °C.
-        If InStr(MyOptidew.Units, "F") > 0 Then
-            dewpoint = (dewpoint - 32) / 1.8
-            temp = (temp - 32) / 1.8
-        End If
+        dewpoint = InCelsius(dewpoint)
+        temp = InCelsius(temp)
 
         Dim swvp As Single = GetSwvpWater(dewpoint)
         ' Absolute humidity in g/m3. Dp 10 °C and t 20 °C give 0.002167 * 1228 / 293.15 * 1000 ≈
@@ -589,7 +589,7 @@ Public Class classOPTIDEW
     End Function
 
     Public Function correctgKG(dewpoint As Single) As Single
-        If InStr(MyOptidew.Units, "F") > 0 Then dewpoint = (dewpoint - 32) / 1.8
+        dewpoint = InCelsius(dewpoint)
 
         Dim swvp As Single = GetSwvpWater(dewpoint)
         ' Mixing ratio in g/kg. PressureValue is multiplied by 1000 to match swvp's pascals, so it
