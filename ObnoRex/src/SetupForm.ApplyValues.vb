@@ -403,7 +403,7 @@ Partial Public Class SetupForm
 
             If PageType = UASInterface.SetupPageType.Normal Or PageType = UASInterface.SetupPageType.Mixed Then
 
-                Dim cap As String = If(ToolPanel.GetControlFromPosition(0, row) Is Nothing, "", ToolPanel.GetControlFromPosition(0, row).Text)
+                Dim cap As String = ToolPanel.GetControlFromPosition(0, row)?.Text
                 Status("")
                 MsgBox("An error occured when attempting to write" & vbCr & "'" & WriteValue & "' to '" & cap & "'" & vbCr & vbCr & "Please check the validity of value " & WriteValue, vbCritical + vbOKOnly, MYTITLE)
 
