@@ -107,12 +107,10 @@ Partial Public Class FormMAIN
         If AvailableData = 0 Then Exit Sub
         xarray(0) = m_start.Add(elapsedtime)
 
-        If xarray.Length > 0 Then
-            ' Every series gets the same timestamp for this sample.
-            For x = 1 To UBound(xarray)
-                xarray(x) = xarray(0)
-            Next
-        End If
+        ' Every series gets the same timestamp for this sample.
+        For x = 1 To UBound(xarray)
+            xarray(x) = xarray(0)
+        Next
 
         'For each series in the chart graph, find the current data value from the data object
         DeviceProperty = 0
