@@ -59,7 +59,6 @@ Partial Public Class SetupForm
                 End If
                 myline = myfile.ReadLine
             Loop
-            myfile.Close()
             End Using
             Return True
         Catch ex As Exception
@@ -115,7 +114,6 @@ Partial Public Class SetupForm
                 myline = myfile.ReadLine
             Loop
 
-            myfile.Close()
             End Using
             Return True
         Catch ex As Exception
