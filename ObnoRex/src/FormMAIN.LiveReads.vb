@@ -198,7 +198,7 @@ Partial Public Class FormMAIN
         Dim CriticalValuesInRow As String = ""
         Dim TextColor, CellColor As Color
         TextColor = Color.Black
-        For row As UShort = 0 To Dt.Rows.Count - 1
+        For row As Integer = 0 To Dt.Rows.Count - 1
             For col As UShort = 0 To Dt.Columns.Count - 1
                 CriticalValuesInRow = LCase(Dt.Rows(row)(col).ToString)
 
@@ -342,12 +342,11 @@ Partial Public Class FormMAIN
         Next
 
         gridLIVE.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
-        ' At least one row is always created.
-        If maxrow = 0 Then maxrow = 1
         ' Mono applies no AutoSizeRowsMode and draws no text in a cell less than 4 px taller than
         ' its font, so the rows start tall enough for the value font.
         gridLIVE.RowTemplate.Height = gridLIVE.Columns(1).DefaultCellStyle.Font.Height + 4
-        gridLIVE.Rows.Add(maxrow)
+        ' Layout rows count from 0, so rows 0 to maxrow are created.
+        gridLIVE.Rows.Add(maxrow + 1)
 
         'enable double buffering to fix flickering
         SetDoubleBuffered(gridLIVE)

@@ -128,8 +128,9 @@ Public Class frmCHARTOPTIONS
                     End If
                 End If
             Next
-            ' Only the ticked series are saved, so an all-hidden chart stores an empty list.
-            MyUserSettings.UpdateChartSettings(MyDeviceInterface.MyDeviceDescription.DeviceName.ToLower, updownXSPAN.Value, txtYMAX.Text, txtYMIN.Text, seriesVisible, AmIOldOptidew())
+            ' Only the ticked series are saved, so an all-hidden chart stores an empty list. They
+            ' are saved only when asked to.
+            If Savetosettings Then MyUserSettings.UpdateChartSettings(MyDeviceInterface.MyDeviceDescription.DeviceName.ToLower, updownXSPAN.Value, txtYMAX.Text, txtYMIN.Text, seriesVisible, AmIOldOptidew())
         Catch ex As Exception
             AppLog("Failed to save chart settings", False)
         End Try

@@ -1315,6 +1315,8 @@ Public Class frmPROFILING
             ' stopped by tmrTIMER_Tick or by the controller worker.
             If MyProfile.State = ProfState.Paused Then
                 MyProfile.State = ProfState.Stopped
+                ' A pause during temperature settling leaves the settling timer running.
+                Me.tmrTEMPSETTLED.Stop()
                 Me.ProfileStopped()
             Else
                 MyProfile.State = ProfState.Stopping
@@ -1364,8 +1366,10 @@ Public Class frmPROFILING
             End If
             Me.GenSerialPort = New IO.Ports.SerialPort()
             Dim ConnOk As Boolean = Me.TestSerialPort(Me.GenSerialPort, Me.HumGenType, CommNum) : Me.picTICK.Visible = True
+            ' Connected tells the connect form that an Optidew is on its own connection, whose port
+            ' a relaunched profiling window would then use. The generator's port is not that one.
             If Not ConnOk Then
-                If OldOptidew IsNot Nothing Then OldOptidew.Connected = True
+                If OldOptidew IsNot Nothing Then OldOptidew.Connected = False
                 Return False
             Else
                 If OldOptidew IsNot Nothing Then OldOptidew.Connected = False

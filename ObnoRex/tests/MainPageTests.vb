@@ -92,6 +92,30 @@ Public Class MainPageTests
                 File.Delete(F)
                 Rig.Send("set 1 150")
                 Assert.True(StandIn.Pump(Function() Value("Dew point") = "15.0"))
+                ' A table with no rows leaves the header row alone.
+                Dim Empty As New DataTable
+                For Each C In {"Description", "Value", "Unit", "Status", "Notes"} : Empty.Columns.Add(C) : Next
+                MainForm.FillDataTableManually(Empty)
+                Assert.Equal(1, MainForm.gridLIVE.RowCount)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChartOptionsClose_LeavesTheStoredChartSettings()
+        StandIn.WithBlankSettings(
+            Sub(Settings)
+                Dim Before = File.ReadAllText(Settings)
+                Assert.True(MyXML.ReadXML(Path.Combine(Base, "Devices", "s4000.xml"), MyDeviceInterface.MyDeviceDescription))
+                MainForm = New FormMAIN
+                MainForm.InitChart(MyDeviceInterface.MyDeviceDescription)
+                MainForm.Show()
+                ' This is no service build, so there is no "use settings" box to tick.
+                ChartOptionsForm.Show()
+                ChartOptionsForm.updownXSPAN.Value = 5
+                ChartOptionsForm.btnCLOSE.PerformClick()
+                ChartOptionsForm.Hide()
+                MainForm.Hide()
+                Assert.Equal(Before, File.ReadAllText(Settings))
             End Sub)
     End Sub
 
@@ -116,6 +140,8 @@ Public Class MainPageTests
         MainForm.InitChart(D)
         MainForm.Show()
         Try
+            ' Layout rows 0 to 4 are all there before the first reading.
+            Assert.Equal(5, MainForm.gridLIVE.RowCount)
             Receive(&H4120) ' 10.0
             ' Layout "1:0,0": label, value and unit of property 1 from grid column 0 of row 0.
             Assert.Equal({"Dew point", "10.0", "°C"}, {0, 1, 2}.Select(Function(c) CStr(MainForm.gridLIVE.Item(c, 0).Value)))

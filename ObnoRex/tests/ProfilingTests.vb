@@ -110,22 +110,27 @@ Public Class ProfilingTests
     End Sub
 
     <Fact>
+    Public Sub OpticalPortThatFailsToOpenLeavesTheOptidewUnconnected()
+        NewForm(UASInterface.HumGenerator.OPTICAL)
+        f.comboCOMMPORT.Items.Add("Serial port (/dev/ttyS99)")
+        f.comboCOMMPORT.SelectedItem = "Serial port (/dev/ttyS99)"
+        f.btnCONNECT.PerformClick()
+        Assert.False(f.btnSTART.Enabled)
+        Assert.False(OldOptidew.Connected)
+    End Sub
+
+    <Fact>
     Public Sub Dg4EditDpsLeavesAnUnchangedListAsItWas()
-        Dim Settings = Path.GetTempFileName, Was = MyUserSettings.FilePath
-        Try
-            Assert.True(MyUserSettings.CreateBlankFile(Settings))
-            MyUserSettings.FilePath = Settings
-            Dim Before = MyUserSettings.getAppSettingsXml(Settings).profiling.dg4
-            MyUserSettings.MyAppSettings.profiling.dg4 = Before
-            NewForm(UASInterface.HumGenerator.DG4)
-            ' OK on the list as the box offers it
-            Assert.Contains("DG-4 dewpoints saved.", StandIn.Answer(Sub() f.btnEDITDPS.PerformClick()))
-            Assert.Equal(Before, MyUserSettings.getAppSettingsXml(Settings).profiling.dg4)
-            Assert.Equal(Before, String.Join("|", f.DG4Dps))
-        Finally
-            MyUserSettings.FilePath = Was
-            File.Delete(Settings)
-        End Try
+        StandIn.WithBlankSettings(
+            Sub(Settings)
+                Dim Before = MyUserSettings.getAppSettingsXml(Settings).profiling.dg4
+                MyUserSettings.MyAppSettings.profiling.dg4 = Before
+                NewForm(UASInterface.HumGenerator.DG4)
+                ' OK on the list as the box offers it
+                Assert.Contains("DG-4 dewpoints saved.", StandIn.Answer(Sub() f.btnEDITDPS.PerformClick()))
+                Assert.Equal(Before, MyUserSettings.getAppSettingsXml(Settings).profiling.dg4)
+                Assert.Equal(Before, String.Join("|", f.DG4Dps))
+            End Sub)
     End Sub
 
     <Fact>

@@ -89,6 +89,19 @@ Public Class StandIn
         Return Texts
     End Function
 
+    ''' <summary>Runs Body with the program's settings in a new blank file, deleted after.</summary>
+    Public Shared Sub WithBlankSettings(Body As Action(Of String))
+        Dim Settings = Path.GetTempFileName, Was = MyUserSettings.FilePath
+        Try
+            Assert.True(MyUserSettings.CreateBlankFile(Settings))
+            MyUserSettings.FilePath = Settings
+            Body(Settings)
+        Finally
+            MyUserSettings.FilePath = Was
+            File.Delete(Settings)
+        End Try
+    End Sub
+
     Private Shared Function FindRoot(Dir As String) As String
         Do Until Directory.Exists(Path.Combine(Dir, "stubs"))
             Dir = Path.GetDirectoryName(Dir.TrimEnd("/"c))
