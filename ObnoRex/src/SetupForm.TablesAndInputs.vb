@@ -49,7 +49,7 @@ Partial Public Class SetupForm
 
         Dim iColor As Color
         For rr As UShort = 1 To Rows
-            If LCase(MyDeviceInterface.MyDeviceDescription.SpecialFunction) = "softwarecorf" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "easidew") And InStr(LCase(lblTITLE.Text), "calibration") And AmIDefG() Then
+            If LCase(MyDeviceInterface.MyDeviceDescription.SpecialFunction) = "softwarecorf" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "easidew") > 0 And InStr(LCase(lblTITLE.Text), "calibration") > 0 And AmIDefG() Then
                 ' Under this condition the row headers are shown converted by DegCtoF to one
                 ' decimal place.
                 Call SetCellXY(0, rr, FormatNumber(DegCtoF(TableInput.TableRowHeaders(rr - 1)), 1, TriState.True, TriState.False, TriState.False), gridTABLE, Color.DimGray, iColor, True)
@@ -131,7 +131,7 @@ Partial Public Class SetupForm
 
         Dim iColor As Color
         For rr As UShort = 1 To Rows
-            If LCase(MyDeviceInterface.MyDeviceDescription.SpecialFunction) = "softwarecorf" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "easidew") And InStr(LCase(lblTITLE.Text), "calibration") And AmIDefG() Then
+            If LCase(MyDeviceInterface.MyDeviceDescription.SpecialFunction) = "softwarecorf" And InStr(LCase(MyDeviceInterface.MyDeviceDescription.DeviceName), "easidew") > 0 And InStr(LCase(lblTITLE.Text), "calibration") > 0 And AmIDefG() Then
                 Call SetCellXY(0, rr, FormatNumber(DegCtoF(TableInput.TableRowHeaders(rr - 1)), 1, TriState.True, TriState.False, TriState.False), gridTABLE, Color.DimGray, iColor, True)
             ElseIf InStr(TableInput.TableRowHeaders(rr - 1).ToLower, "#blank") > 0 Then
                 Call SetCellXY(0, rr, "", gridTABLE, Color.DimGray, iColor, True)

@@ -228,7 +228,7 @@ Partial Public Class SetupForm
                 ' The concrete register type is resolved from the device description and the
                 ' current register cache.
                 VarType = MyDeviceInterface.GetVariableRegType(DevP, Regs, MyDeviceInterface.MyDeviceDescription)
-                NewValueIb = GetValueToWrite(VarType, valueToWrite)
+                NewValueIb = GetValueToWrite(VarType, valueToWrite, Regs, If(sp(6).Length > 0, sp(6), sp(1)))
             Case RegType.DAC_PropINT
                 ' valueToWrite is a string. "+" and "*" with a number convert it numerically, so
                 ' "25" writes 225 here and "3.5" writes 35 below. A negative result makes the
@@ -526,10 +526,10 @@ Partial Public Class SetupForm
 
     End Function
     ''' <summary>
-    ''' Encodes a value for a register type resolved at run time. AL, AH and types not listed return
-    ''' an empty string.
+    ''' Encodes a value for a register type resolved at run time. AL and AH keep the other byte of
+    ''' Regs(RegNum). Types not listed return an empty string.
     ''' </summary>
-    Private Function GetValueToWrite(ByVal Rt As UASInterface.RegType, ByVal NewValue As String) As String
+    Private Function GetValueToWrite(ByVal Rt As UASInterface.RegType, ByVal NewValue As String, ByVal Regs() As UInt16, ByVal RegNum As UInt16) As String
         Dim vw As String = ""
         Select Case Rt
             Case RegType.A0
@@ -543,7 +543,7 @@ Partial Public Class SetupForm
             Case RegType.A4
                 vw = CType(REGA4(NewValue), UInt32).ToString
             Case RegType.AL
-
+                vw = REGAL(NewValue, Regs, RegNum).ToString
             Case RegType.L0
                 vw = CType(REGB0(NewValue), UInt32).ToString
             Case RegType.L1
@@ -551,6 +551,7 @@ Partial Public Class SetupForm
             Case RegType.L2
                 vw = CType(REGB2(NewValue), UInt32).ToString
             Case RegType.AH
+                vw = REGAH(NewValue, Regs, RegNum).ToString
             Case RegType.FORMAT
                 vw = NewValue
             Case RegType.G1

@@ -85,6 +85,15 @@ Public Class SetupPageTests
         ' 1.1 is &H3F8CCCCD: the high word goes to Regnum, the low word to Regnum + 1
         Assert.Equal(classModBUSV2.ErrCode.OK, Invoke(f, "WriteTextValue", "1.1|40|FLOATB0B1_STARTDECR|0|100||", New UShort(99) {}, 0))
         Assert.Equal(New UShort() {&H3F8C, &HCCCD}, Regs(40, 2))
+        ' A type looked up at write time: a high byte keeps the register's low byte
+        Dim D = MyDeviceInterface.MyDeviceDescription
+        D.LookupValues = D.LookupValues.Append(New UASInterface.LookupValue With {.Name = "VariableLetter", .LogicType = UASInterface.LogicBuild.EXCLUSIVE,
+            .Logic = {New UASInterface.LookupValueLogic With {.LogicOperator = UASInterface.LogicOperator.NONE, .Relation = "equals", .ReturnValue = "AH"}}}).ToArray
+        MyDeviceInterface.MyDeviceDescription = D
+        Dim Cache(99) As UShort
+        Cache(41) = &H3456
+        Assert.Equal(classModBUSV2.ErrCode.OK, Invoke(f, "WriteTextValue", "18|41|VariableLetter|0|255||", Cache, 0))
+        Assert.Equal(New UShort() {&H1256}, Regs(41, 1))
 
         ' Whole-table writes go out in pages of at most 60 registers
         Assert.Equal({"60..60 = 7"}, WriteAll(f, {"Reg(60).RWALL"}, {"7"}))
@@ -95,6 +104,19 @@ Public Class SetupPageTests
         f.DrawTable(New UASInterface.Input With {.TableColumnHeaders = {"", "v"}, .TableRowHeaders = {"a", "b", "c"}, .TableColumnCells = {New String() {"Reg(60).A1", "Reg(61).A1", "Reg(62).A1"}}}, False)
         For r = 1 To 3 : f.gridTABLE(1, r).Value = CStr({1, 2, 0}(r - 1)) : Next
         Assert.True(Invoke(f, "checkTable", "col1(rows=1-2,max=10,min=0,ascending,dif=5,mindif=0)", New List(Of String)))
+
+        ' An Easidew calibration table shows its row headers in °F when °F is chosen
+        Dim WasCorF = Global.ObnoRex.My.Settings.CorF
+        Try
+            Global.ObnoRex.My.Settings.CorF = "°F"
+            MyDeviceInterface.MyDeviceDescription.SpecialFunction = "softwarecorf"
+            MyDeviceInterface.MyDeviceDescription.DeviceName = "Easidew"
+            f.lblTITLE.Text = "Sensor calibration"
+            f.DrawTable(New UASInterface.Input With {.TableColumnHeaders = {"", "v"}, .TableRowHeaders = {"20"}, .TableColumnCells = {New String() {"Reg(60).A1"}}}, False)
+            Assert.Equal("68.0", GetCell(0, 1, f.gridTABLE))
+        Finally
+            Global.ObnoRex.My.Settings.CorF = WasCorF
+        End Try
     End Sub
 
     Private Function WriteAll(f As SetupForm, Cells() As String, Values() As String) As String()
