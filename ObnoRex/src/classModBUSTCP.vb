@@ -125,10 +125,13 @@ Public Class classModBUSTCP
             ' was.
             If RESULT = CommsResponse.OK Then
                 Regs = TCPRegisters
+                Return classModBUSV2.ErrCode.OK
             End If
         Else
             Return classModBUSV2.ErrCode.PORTERROR
         End If
+        ' An error reply, or no reply before the timeout
+        Return classModBUSV2.ErrCode.OTHER
     End Function
 
     ''' <summary>

@@ -77,6 +77,11 @@ Public Class ModbusTcpTests
             winTECHForm.TCPTimeOut = 300
             Assert.Equal(E.OK, winTECHForm.ConnectTCP(1, "127.0.0.1", MutePort))
             Assert.Equal(E.READERROR, winTECHForm.ReadRegistersSyncRetry(1, 0, 1, Nothing))
+            ' The plain TCP class too: a read with no reply is no success
+            Dim Tcp As New classModBUSTCP With {.TCPTimeOut = 300}
+            Tcp.Connect(1, "127.0.0.1", MutePort)
+            StandIn.Pump(Function() False, 1)
+            Assert.Equal(E.OTHER, Tcp.ReadRegistersSync(1, 1, 1, Nothing))
         Finally
             mute.Stop()
         End Try
