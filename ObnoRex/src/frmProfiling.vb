@@ -1367,14 +1367,10 @@ Public Class frmPROFILING
             Me.GenSerialPort = New IO.Ports.SerialPort()
             Dim ConnOk As Boolean = Me.TestSerialPort(Me.GenSerialPort, Me.HumGenType, CommNum) : Me.picTICK.Visible = True
             ' Connected tells the connect form that an Optidew is on its own connection, whose port
-            ' a relaunched profiling window would then use. The generator's port is not that one.
-            If Not ConnOk Then
-                If OldOptidew IsNot Nothing Then OldOptidew.Connected = False
-                Return False
-            Else
-                If OldOptidew IsNot Nothing Then OldOptidew.Connected = False
-                Return True
-            End If
+            ' a relaunched profiling window would then use. The generator's port is not that one,
+            ' whether it opened or not.
+            If OldOptidew IsNot Nothing Then OldOptidew.Connected = False
+            Return ConnOk
         ElseIf Me.HumGenType = UASInterface.HumGenerator.VDS Then
             If MyEurotherm IsNot Nothing Then
                 MyEurotherm.DisconnectEurotherm()
