@@ -115,6 +115,8 @@ Public Class frmCHARTOPTIONS
 
     Private Sub SaveSettings(Optional Savetosettings As Boolean = False)
 
+        ' The settings are written only when asked to.
+        If Not Savetosettings Then Exit Sub
         Dim seriesVisible As New List(Of String)
         Try
             'Series
@@ -128,9 +130,8 @@ Public Class frmCHARTOPTIONS
                     End If
                 End If
             Next
-            ' Only the ticked series are saved, so an all-hidden chart stores an empty list. They
-            ' are saved only when asked to.
-            If Savetosettings Then MyUserSettings.UpdateChartSettings(MyDeviceInterface.MyDeviceDescription.DeviceName.ToLower, updownXSPAN.Value, txtYMAX.Text, txtYMIN.Text, seriesVisible, AmIOldOptidew())
+            ' Only the ticked series are saved, so an all-hidden chart stores an empty list.
+            MyUserSettings.UpdateChartSettings(MyDeviceInterface.MyDeviceDescription.DeviceName.ToLower, updownXSPAN.Value, txtYMAX.Text, txtYMIN.Text, seriesVisible, AmIOldOptidew())
         Catch ex As Exception
             AppLog("Failed to save chart settings", False)
         End Try
